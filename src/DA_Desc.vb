@@ -377,7 +377,7 @@ L0:
 		End If
 		' The drive letter is combined with the directory entry after its first two characters.
 		' The path always ends in "\", because file names are appended to it directly.
-		curDigiAlbum.AddDescImagePath = VB.Left(Drive1.Items(Drive1.SelectedIndex), 1) & ":" & Mid(Dir1.DirList(Dir1.DirListIndex), 3)
+		curDigiAlbum.AddDescImagePath = Dir1.DirList(Dir1.DirListIndex)
 		If VB.Right(curDigiAlbum.AddDescImagePath, 1) <> "\" Then
 			curDigiAlbum.AddDescImagePath = curDigiAlbum.AddDescImagePath & "\"
 		End If

@@ -14,7 +14,7 @@ Friend Class DA_ExifAdjustDateTime
 		' The drive letter comes from the drive list and the rest from the DirList entry after its
 		' first two characters. For example, drive "c:" and "C:\Photos\Trip" give
 		' "c:\Photos\Trip".
-		init.curDigiAlbum.ExifAdjustDateTimePath = VB.Left(Drive1.Items(Drive1.SelectedIndex), 1) & ":" & Mid(Dir1.DirList(Dir1.DirListIndex), 3)
+		init.curDigiAlbum.ExifAdjustDateTimePath = Dir1.DirList(Dir1.DirListIndex)
 		
 	End Sub
 	

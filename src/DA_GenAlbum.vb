@@ -30,13 +30,13 @@ Partial Friend Class DA_GenAlbum
         ' Builds the path from the drive letter of the drive list and the folder part of the
         ' directory list, which drops its first two characters (the drive and colon). For example,
         ' drive item "d: [DATA]" and directory "d:\Fotos\2010" give "d:\Fotos\2010".
-        curDigiAlbum.GenAlbumSourcePath = Microsoft.VisualBasic.Left(Drive1.Items(Drive1.SelectedIndex), 1) & ":" & Mid(Dir1.DirList(Dir1.DirListIndex), 3)
+        curDigiAlbum.GenAlbumSourcePath = Dir1.DirList(Dir1.DirListIndex)
         ' A drive root already ends in a backslash, so only non-root folders get one added, and
         ' "d:\" never becomes "d:\\".
-        If Right(curDigiAlbum.GenAlbumSourcePath, 1) <> "\" Then curDigiAlbum.GenAlbumSourcePath = curDigiAlbum.GenAlbumSourcePath & "\"
+        If Microsoft.VisualBasic.Right(curDigiAlbum.GenAlbumSourcePath, 1) <> "\" Then curDigiAlbum.GenAlbumSourcePath = curDigiAlbum.GenAlbumSourcePath & "\"
 
-        curDigiAlbum.GenAlbumDestPath = Microsoft.VisualBasic.Left(Drive2.Items(Drive2.SelectedIndex), 1) & ":" & Mid(Dir2.DirList(Dir2.DirListIndex), 3)
-        If Right(curDigiAlbum.GenAlbumDestPath, 1) <> "\" Then curDigiAlbum.GenAlbumDestPath = curDigiAlbum.GenAlbumDestPath & "\"
+        curDigiAlbum.GenAlbumDestPath = Dir2.DirList(Dir2.DirListIndex)
+        If Microsoft.VisualBasic.Right(curDigiAlbum.GenAlbumDestPath, 1) <> "\" Then curDigiAlbum.GenAlbumDestPath = curDigiAlbum.GenAlbumDestPath & "\"
 
         ' 9999 stands for "no button checked", for example after OptionReset. Load checks no
         ' button for it, so the value survives a reopen of the dialog.
@@ -104,8 +104,8 @@ Partial Friend Class DA_GenAlbum
         Me.Close()
     End Sub
     Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Click
-        curDigiAlbum.GenAlbumSourcePath = Microsoft.VisualBasic.Left(Drive1.Items(Drive1.SelectedIndex), 1) & ":" & Mid(Dir1.DirList(Dir1.DirListIndex), 3)
-        If Right(curDigiAlbum.GenAlbumSourcePath, 1) <> "\" Then curDigiAlbum.GenAlbumSourcePath = curDigiAlbum.GenAlbumSourcePath & "\"
+        curDigiAlbum.GenAlbumSourcePath = Dir1.DirList(Dir1.DirListIndex)
+        If Microsoft.VisualBasic.Right(curDigiAlbum.GenAlbumSourcePath, 1) <> "\" Then curDigiAlbum.GenAlbumSourcePath = curDigiAlbum.GenAlbumSourcePath & "\"
         SetDirAndDriveControl(curDigiAlbum.GenAlbumSourcePath, Dir2, Drive2)
     End Sub
     Private Sub CommandDelete_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CommandDelete.Click
@@ -189,13 +189,13 @@ Partial Friend Class DA_GenAlbum
         If InitalizingFileBoxParms Then
             Exit Sub
         End If
-        curDigiAlbum.GenAlbumSourcePath = Microsoft.VisualBasic.Left(Drive1.Items(Drive1.SelectedIndex), 1) & ":" & Mid(Dir1.DirList(Dir1.DirListIndex), 3)
-        If Right(curDigiAlbum.GenAlbumSourcePath, 1) <> "\" Then curDigiAlbum.GenAlbumSourcePath = curDigiAlbum.GenAlbumSourcePath & "\"
+        curDigiAlbum.GenAlbumSourcePath = Dir1.DirList(Dir1.DirListIndex)
+        If Microsoft.VisualBasic.Right(curDigiAlbum.GenAlbumSourcePath, 1) <> "\" Then curDigiAlbum.GenAlbumSourcePath = curDigiAlbum.GenAlbumSourcePath & "\"
     End Sub
     Private Sub Dir2_Change(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Dir2.Change
         If InitalizingFileBoxParms Then Exit Sub
-        curDigiAlbum.GenAlbumDestPath = Microsoft.VisualBasic.Left(Drive2.Items(Drive2.SelectedIndex), 1) & ":" & Mid(Dir2.DirList(Dir2.DirListIndex), 3)
-        If Right(curDigiAlbum.GenAlbumDestPath, 1) <> "\" Then curDigiAlbum.GenAlbumDestPath = curDigiAlbum.GenAlbumDestPath & "\"
+        curDigiAlbum.GenAlbumDestPath = Dir2.DirList(Dir2.DirListIndex)
+        If Microsoft.VisualBasic.Right(curDigiAlbum.GenAlbumDestPath, 1) <> "\" Then curDigiAlbum.GenAlbumDestPath = curDigiAlbum.GenAlbumDestPath & "\"
     End Sub
     Private Sub Drive1_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Drive1.SelectedIndexChanged
         If Not InitalizingFileBoxParms Then UpdateDirFromDriveControl(Dir1, Drive1)

@@ -3,17 +3,13 @@ Imports VB = Microsoft.VisualBasic
 Module ExecAndWait
     ' Fuer den Aufruf von fWait
     Private Declare Function GetWindowsDirectory Lib "kernel32" Alias "GetWindowsDirectoryA" (ByVal lpBuffer As String, ByVal nSize As Integer) As Integer
-    Private Declare Function OpenProcess Lib "kernel32" (ByVal dwDesiredAccess As Integer, ByVal bInheritHandle As Integer, ByVal dwProcessId As Integer) As Integer
     Private Declare Function WaitForSingleObject Lib "kernel32" (ByVal hHandle As Integer, ByVal dwMilliseconds As Integer) As Integer
-    Private Declare Function GetExitCodeProcess Lib "kernel32" (ByVal hProcess As Integer, ByRef lpExitCode As Integer) As Integer
-    Private Declare Function CloseHandle Lib "kernel32" (ByVal hObject As Integer) As Integer
 
     Private Const PROCESS_ALL_ACCESS = &H1F0FFF
     Private Const STILL_ACTIVE = &H103
     Private Const INFINITE = &HFFFF
 
     ' Fuer den Aufruf von ZipProject
-    Public Declare Sub Sleep Lib "kernel32" Alias "Sleep" (ByVal dwMilliseconds As Integer)
 
     ' Fuer SetThreadPriority
     Public Const THREAD_BASE_PRIORITY_MIN As Short = -2
@@ -33,9 +29,6 @@ Module ExecAndWait
     '	'Lowest priority over the thread priority class 
     Public Const THREAD_PRIORITY_BELOW_NORMAL = -1
     ' 1 less priority than NORMAL over the thread priority class 
-    Public Declare Function GetThreadPriority Lib "kernel32" Alias "GetThreadPriority" (ByVal hThread As Integer) As Integer
-    Public Declare Function SetThreadPriority Lib "kernel32" Alias "SetThreadPriority" (ByVal hThread As Integer, ByVal nPriority As Integer) As Integer
-    Public Declare Function GetCurrentThread Lib "kernel32" () As Integer
 
 
     Public Function fWait(ByVal lProgID As Integer) As Integer

@@ -77,9 +77,6 @@ Module FileLib
     ' Rückgabe 1, wenn dateTime1 später als dateTime2
     ' Rückgabe -1, wenn dateTime1 VOR dateTime2
     ' Rückgabe 0, wenn beide Zeiten gleich sind
-    Public Declare Function CompareFileTime Lib "KERNEL32" _
-    (ByRef lpFileTime1 As FILETIME, _
-    ByRef lpFileTime2 As FILETIME) As Integer
 
 #End Region
 
@@ -88,9 +85,6 @@ Module FileLib
     '   LPCTSTR lpFileName, // file name
     '   LPWIN32_FIND_DATA lpFindFileData // data buffer
     '   );
-    Public Declare Function FindFirstFile Lib "KERNEL32" Alias "FindFirstFileA" _
-    (ByVal lpFileName As String, _
-    ByRef lpFindFileData As WIN32_FIND_DATA) As Integer
 
 #End Region
 
@@ -98,7 +92,6 @@ Module FileLib
     '   BOOL FindClose(  // close handle
     '   HANDLE hFindFile // file search handle
     '   );
-    Public Declare Function FindClose Lib "KERNEL32" (ByVal hFindFile As Integer) As Integer
 
 #End Region
 
@@ -126,9 +119,6 @@ Module FileLib
     '   LPSYSTEMTIME lpSystemTime   // pointer to structure to receive
     '                               // system time
     '   );
-    Public Declare Function FileTimeToSystemTime Lib "KERNEL32" _
-    (ByRef lpFileTime As FILETIME, _
-    ByRef lpSystemTime As SYSTEMTIME) As Integer
 
 #End Region
 
@@ -145,11 +135,6 @@ Module FileLib
     '   LPTSTR lpTempFileName // pointer to buffer that receives the
     '                         // new filename
     '   );
-    Public Declare Function GetTempFileName Lib "KERNEL32" Alias "GetTempFileNameA" (
-    ByVal lpszPath As String,
-    ByVal lpPrefixString As String,
-    ByVal wUnique As Integer,
-    ByVal lpTempFileName As String) As Integer
 
 #End Region
 
@@ -159,9 +144,6 @@ Module FileLib
     '   DWORD nBufferLength, // size of buffer
     '   LPTSTR lpBuffer      // pointer to buffer for temperary path
     '   );
-    Public Declare Function GetTempPath Lib "KERNEL32" Alias "GetTempPathA" (
-    ByVal nBufferLength As Integer,
-    ByVal lpBuffer As String) As Integer
 
 #End Region
 
@@ -172,10 +154,6 @@ Module FileLib
     '  LPTSTR lpFileName,   // path buffer
     '  DWORD nSize          // size of buffer
     '  );
-    Public Declare Function GetModuleFileName Lib "KERNEL32" Alias "GetModuleFileNameA" (
-    ByVal hModule As Integer,
-    ByVal lpFileName As String,
-    ByVal nSize As Integer) As Integer
 
 #End Region
 
@@ -575,7 +553,7 @@ Catchcode:
             ' With pathname "C:\a\", "C:\a\x.jpg" gives "x.jpg"; with pathname "C:\a", it leaves
             ' "\x.jpg".
             If Left(thenode, Len(pathname)) = pathname Then
-                thenode = Mid(thenode, Len(pathname) + 1)
+                thenode = Mid(thenode, Len(pathname) + 1).TrimStart("/"c)
             End If
             If thenode <> "." And thenode <> ".." Then
                 dirnodes.Add(thenode)

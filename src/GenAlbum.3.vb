@@ -22,24 +22,24 @@ Partial Module GenAlbum
         relimagepath = ""
         GetDirPrintInfo(genpathinfo.pathname.src, genpathinfo.pathname.dst, thumbnailDir, relpath, relimagepath)
 
-        SetStdVarVal(varset, T_VarKeyIndex.thethumbnaildirectory, thumbnailDir)
-        SetStdVarVal(varset, T_VarKeyIndex.therelthumbnaildirectory, thumbnailDir)
+        SetStdVarVal(varset, CHAPTER_TITLE, thumbnailDir)
+        SetStdVarVal(varset, CUR_TITLE_PRINT_SHORT, thumbnailDir)
         ' An empty path leaves the variable undefined rather than empty. SetScaledChapterVars
         ' checks therelimagepath with IsStdVarDefined.
         If relpath <> "" Then
-            SetStdVarVal(varset, T_VarKeyIndex.therelpath, relpath)
+            SetStdVarVal(varset, CHAPTER_DESC, relpath)
         Else
-            ResetStdVar(varset, T_VarKeyIndex.therelpath)
+            ResetStdVar(varset, CHAPTER_DESC)
         End If
         If relimagepath <> "" Then
-            SetStdVarVal(varset, T_VarKeyIndex.therelimagepath, relimagepath)
+            SetStdVarVal(varset, CHAPTER_MAINFULLPICFILENAME, relimagepath)
         Else
-            ResetStdVar(varset, T_VarKeyIndex.therelimagepath)
+            ResetStdVar(varset, CHAPTER_MAINFULLPICFILENAME)
         End If
         If chapterinfo.image_count > 0 Then
-            SetStdVarVal(varset, T_VarKeyIndex.thepicturecount, StrInt(chapterinfo.image_count, 0))
+            SetStdVarVal(varset, CHAPTER_IMAGECOUNT, StrInt(chapterinfo.image_count, 0))
         Else
-            ResetStdVar(varset, T_VarKeyIndex.thepicturecount)
+            ResetStdVar(varset, CHAPTER_IMAGECOUNT)
         End If
 
         'Retrieve date/time of first and last chapter image
@@ -77,9 +77,9 @@ Partial Module GenAlbum
             If EarliestExifRec.date_.year_ <> LatestExifRec.date_.year_ Or EarliestExifRec.date_.month_ <> LatestExifRec.date_.month_ Or EarliestExifRec.date_.day_ <> LatestExifRec.date_.day_ Then s = s & LatestExifRec.date_.day_ & "." & LatestExifRec.date_.month_ & "." & LatestExifRec.date_.year_ & "&nbsp;&nbsp;"
             s = s & LatestExifRec.date_.hours & ":" & LatestExifRec.date_.minutes & ":" & LatestExifRec.date_.seconds
 
-            SetStdVarVal(varset, T_VarKeyIndex.thelongfromtodate, s)
+            SetStdVarVal(varset, CHAPTER_DATERANGE, s)
         Else
-            ResetStdVar(varset, T_VarKeyIndex.thelongfromtodate)
+            ResetStdVar(varset, CHAPTER_DATERANGE)
         End If
 
         If theGenAlbumParam.pdfmode Then
@@ -87,9 +87,9 @@ Partial Module GenAlbum
             ' 3 gives 2, rc 5 gives 2, and rc 1 gives 0, which the next line lifts to 1.
             Dim TOCChapterCount As Integer = rc / 2
             If TOCChapterCount < 1 Then TOCChapterCount = 1
-            SetStdVarVal(varset, T_VarKeyIndex.theint, StrInt(TOCChapterCount, 0))
+            SetStdVarVal(varset, CHAPTER_NESTING_LEVEL, StrInt(TOCChapterCount, 0))
         Else
-            SetStdVarVal(varset, T_VarKeyIndex.theint, StrInt(rc, 0))
+            SetStdVarVal(varset, CHAPTER_NESTING_LEVEL, StrInt(rc, 0))
         End If
 
     End Sub
@@ -103,52 +103,52 @@ Partial Module GenAlbum
         Dim scaledthumbnaildirname As String
         Dim scaledsubchapterdir As String = ""
         Dim scaledthumbnailsubchapterdir As String = ""
-        If IsStdVarDefined(varset, T_VarKeyIndex.therelimagepath) Then
-            SplitPathWithSubChapterDir(genpathinfo.pathname.src & GetStdVarVal(varset, T_VarKeyIndex.therelimagepath), relimagepath, relimagesubchapterdir)
-            SplitPathWithSubChapterDir(genpathinfo.pathname.dst & GetStdVarVal(varset, T_VarKeyIndex.therelimagepath), scaledsubchapterdir, scaledthumbnailsubchapterdir)
+        If IsStdVarDefined(varset, CHAPTER_MAINFULLPICFILENAME) Then
+            SplitPathWithSubChapterDir(genpathinfo.pathname.src & GetStdVarVal(varset, CHAPTER_MAINFULLPICFILENAME), relimagepath, relimagesubchapterdir)
+            SplitPathWithSubChapterDir(genpathinfo.pathname.dst & GetStdVarVal(varset, CHAPTER_MAINFULLPICFILENAME), scaledsubchapterdir, scaledthumbnailsubchapterdir)
             link = GetImageInfo(relimagepath, relimagesubchapterdir)
             Dim relDstDir As String = EvalRelLink(genpathinfo.pathname.dst, scaledsubchapterdir)
             scaledimagedirname = ConcatPathname(relDstDir, EvalImageDirName(scaledpagescheme.ScaledImageSize.width, scaledpagescheme.ScaledImageSize.height))
-            SetStdVarVal(varset, T_VarKeyIndex.thepicturersrc, scaledimagedirname & "\" _
+            SetStdVarVal(varset, CHAPTER_MAINFULLPIC_LINK, scaledimagedirname & "\" _
                    & EvalScaledImageName(link, scaledpagescheme.ScaledImageSize))
             Dim j As Integer
             For j = 1 To albumscheme.actpageschemecount
-                If albumscheme.pageschemes(j).type = PageType.picture Then
-                    SetStdVarVal(varset, T_VarKeyIndex.thepicturepagename, scaledimagedirname & "\" _
+                If albumscheme.pageschemes(j).type = Schemetype_pic Then
+                    SetStdVarVal(varset, CHAPTER_MAINFULLPAGE_LINK, scaledimagedirname & "\" _
                                        & EvalPicturePageName(link, albumscheme, albumscheme.pageschemes(j).varindex))
                     Exit For
                 End If
             Next
             scaledthumbnaildirname = ConcatPathname(relDstDir, EvalImageDirName(scaledpagescheme.thumbnailsize.width, scaledpagescheme.thumbnailsize.height))
-            SetStdVarVal(varset, T_VarKeyIndex.thethumbnailrsrc, scaledthumbnaildirname & "\" _
+            SetStdVarVal(varset, CHAPTER_MAINTHUMBNAIL_LINK, scaledthumbnaildirname & "\" _
                                        & EvalScaledImageName(link, scaledpagescheme.thumbnailsize))
         Else
-            ResetStdVar(varset, T_VarKeyIndex.thepicturersrc)
-            ResetStdVar(varset, T_VarKeyIndex.thepicturepagename)
-            ResetStdVar(varset, T_VarKeyIndex.thethumbnailrsrc)
+            ResetStdVar(varset, CHAPTER_MAINFULLPIC_LINK)
+            ResetStdVar(varset, CHAPTER_MAINFULLPAGE_LINK)
+            ResetStdVar(varset, CHAPTER_MAINTHUMBNAIL_LINK)
         End If
     End Sub
     Public Sub SetScaledPageSchemeVars(ByRef varset As T_VarVals, ByRef scaledpagescheme As T_ScaledAlbumScheme)
         ' Each link gets an equal share of 100, so 4 per row gives 25. A count of 0 leaves the
         ' variable undefined instead of dividing by zero.
         If scaledpagescheme.LinksPerRow > 0 Then
-            SetStdVarVal(varset, T_VarKeyIndex.thelinkswidth, StrInt(100 / scaledpagescheme.LinksPerRow, 0))
+            SetStdVarVal(varset, SCALEDSCHEME_LINKSPERROW_PERCENT, StrInt(100 / scaledpagescheme.LinksPerRow, 0))
         Else
-            ResetStdVar(varset, T_VarKeyIndex.thelinkswidth)
+            ResetStdVar(varset, SCALEDSCHEME_LINKSPERROW_PERCENT)
         End If
         If scaledpagescheme.ThumbnailsPerRow > 0 Then
-            SetStdVarVal(varset, T_VarKeyIndex.thethumbnailswidth, StrInt(100 / scaledpagescheme.ThumbnailsPerRow, 0))
+            SetStdVarVal(varset, SCALEDSCHEME_THUMBNAILSPERROW_PERCENT, StrInt(100 / scaledpagescheme.ThumbnailsPerRow, 0))
         Else
-            ResetStdVar(varset, T_VarKeyIndex.thethumbnailswidth)
+            ResetStdVar(varset, SCALEDSCHEME_THUMBNAILSPERROW_PERCENT)
         End If
         '21.07.18 NEW
         Dim s2 As String = ""
         Dim s3 As String = ""
         init.GetScaledImageSizeStrings(scaledpagescheme.ScaledImageSize, s2, s3)
-        SetStdVarVal(varset, T_VarKeyIndex.topnaviimagewidth, s2)
-        SetStdVarVal(varset, T_VarKeyIndex.topnaviimageheight, s3)
-        SetStdVarVal(varset, T_VarKeyIndex.indexthumbnailwidth, StrInt(scaledpagescheme.thumbnailsize.width, 0))
-        SetStdVarVal(varset, T_VarKeyIndex.indexthumbnailheight, StrInt(scaledpagescheme.thumbnailsize.height, 0))
+        SetStdVarVal(varset, SCALEDSCHEME_FULLPICWIDTH, s2)
+        SetStdVarVal(varset, SCALEDSCHEME_FULLPICHEIGHT, s3)
+        SetStdVarVal(varset, SCALEDSCHEME_THUMBNAILWIDTH, StrInt(scaledpagescheme.thumbnailsize.width, 0))
+        SetStdVarVal(varset, SCALEDSCHEME_THUMBNAILHEIGHT, StrInt(scaledpagescheme.thumbnailsize.height, 0))
     End Sub
     Public Sub SetIndexPageVars(ByRef varset As T_VarVals, ByRef albumscheme As T_AlbumScheme, ByRef scaledpagescheme As T_ScaledAlbumScheme, ByRef reldir As String, ByRef pagenumber As Integer)
         Dim relfn As String
@@ -157,11 +157,11 @@ Partial Module GenAlbum
         isFirstScaledIndexPage = True
 
         For pageschemeindex = 1 To albumscheme.actpageschemecount
-            If albumscheme.pageschemes(pageschemeindex).type = PageType.indexpage Then
+            If albumscheme.pageschemes(pageschemeindex).type = Schemetype_index Then
                 ' Only the first index page scheme is named "index", and only when there is one
                 ' scaled scheme. Otherwise the album scheme and image size suffixes keep the file
                 ' names of different schemes apart.
-                If theGenAlbumParam.config.actScaledSchemeCount = 1 And albumscheme.pageschemes(pageschemeindex).type = PageType.indexpage And isFirstScaledIndexPage Then
+                If theGenAlbumParam.config.actScaledSchemeCount = 1 And albumscheme.pageschemes(pageschemeindex).type = Schemetype_index And isFirstScaledIndexPage Then
                     relfn = "index"
                     isFirstScaledIndexPage = False
                 Else
@@ -196,7 +196,7 @@ Partial Module GenAlbum
         isFirstIndexPage = True
 
         For pageschemeindex = 1 To albumscheme.actpageschemecount
-            If albumscheme.pageschemes(pageschemeindex).type = PageType.indexpagemain Then
+            If albumscheme.pageschemes(pageschemeindex).type = Schemetype_indexmain Then
                 ' The first main index scheme is named "index" however many scaled schemes there
                 ' are, and no page number is added.
                 If isFirstIndexPage Then
@@ -250,9 +250,9 @@ Partial Module GenAlbum
 
         ' Start with the sub-page variables undefined. thesubpagemaxindex stays undefined when the
         ' chapter fits on one page.
-        ResetStdVar(varset, T_VarKeyIndex.thesubpageindex)
-        ResetStdVar(varset, T_VarKeyIndex.thesubpagemaxindex)
-        ResetStdVar(varset, T_VarKeyIndex.theindexfirstpage)
+        ResetStdVar(varset, CHAPTER_CURSUBPAGEINDEX)
+        ResetStdVar(varset, CHAPTER_MAXSUBPAGEINDEX)
+        ResetStdVar(varset, CHAPTER_ISFIRSTSUBPAGE)
 
 
         ' Each image gets its page number in subpageindex. For example, with 4 thumbnails per row,
@@ -300,10 +300,10 @@ Partial Module GenAlbum
 
         For pageschemeindex = 1 To albumscheme.actpageschemecount
 
-            If albumscheme.pageschemes(pageschemeindex).type = PageType.indexpage Then
+            If albumscheme.pageschemes(pageschemeindex).type = Schemetype_index Then
                 If ShouldPageBeGenerated(varset, albumscheme.pageschemes(pageschemeindex)) Then
                     If scaledpagescheme.chapterdata.maxpage > 1 Then
-                        SetStdVarVal(varset, T_VarKeyIndex.thesubpagemaxindex, StrInt(scaledpagescheme.chapterdata.maxpage, 0))
+                        SetStdVarVal(varset, CHAPTER_MAXSUBPAGEINDEX, StrInt(scaledpagescheme.chapterdata.maxpage, 0))
                     End If
 
                     SetPageSchemeVars(varset, albumscheme.pageschemes(pageschemeindex), genpathinfo)
@@ -347,9 +347,9 @@ Partial Module GenAlbum
                         If outpage = 1 Then firstdstpagename = dstpagename
                         SetPageVarVal(varset, albumscheme.pageschemes(pageschemeindex).varindex, dstpagename)
 
-                        SetStdVarVal(varset, T_VarKeyIndex.thesubpageindex, StrInt(outpage, 0))
+                        SetStdVarVal(varset, CHAPTER_CURSUBPAGEINDEX, StrInt(outpage, 0))
 
-                        If outpage = 1 Then SetStdVarVal(varset, T_VarKeyIndex.theindexfirstpage, "1") Else ResetStdVar(varset, T_VarKeyIndex.theindexfirstpage)
+                        If outpage = 1 Then SetStdVarVal(varset, CHAPTER_ISFIRSTSUBPAGE, "1") Else ResetStdVar(varset, CHAPTER_ISFIRSTSUBPAGE)
 
                         'set Variables
                         SetChapterNaviVarVals(genpathinfo, varset, firstdstpagename, chapterlinkinfo.prevdir, chapterlinkinfo.nextdir, outpage, scaledpagescheme.chapterdata.maxpage, prevpageref, nextpageref)
@@ -407,9 +407,9 @@ Partial Module GenAlbum
                     Next
                     ' Reset after each scheme so the next scheme and later chapters start without
                     ' sub-page values.
-                    ResetStdVar(varset, T_VarKeyIndex.thesubpageindex)
-                    ResetStdVar(varset, T_VarKeyIndex.thesubpagemaxindex)
-                    ResetStdVar(varset, T_VarKeyIndex.theindexfirstpage)
+                    ResetStdVar(varset, CHAPTER_CURSUBPAGEINDEX)
+                    ResetStdVar(varset, CHAPTER_MAXSUBPAGEINDEX)
+                    ResetStdVar(varset, CHAPTER_ISFIRSTSUBPAGE)
                 End If
             End If
         Next

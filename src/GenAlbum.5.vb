@@ -35,9 +35,9 @@ Partial Module GenAlbum
 
         ' IS_ORIG_IMAGE is TRUE only when the original can be shown without a scaled copy.
         If IsScalingOfOrigImageNeeded(curimageinfo, scaledpagescheme.ScaledImageSize) Then
-            var.ResetStdVar(varset, var.VarNames.IS_ORIG_IMAGE)
+            var.ResetStdVar(varset, var.PIC_ISORIGIMAGE)
         Else
-            var.SetStdVarVal(varset, var.VarNames.IS_ORIG_IMAGE, "TRUE")
+            var.SetStdVarVal(varset, var.PIC_ISORIGIMAGE, "TRUE")
         End If
 
         relpicdirname = relpicdirname1
@@ -49,12 +49,12 @@ Partial Module GenAlbum
         If scaledpagescheme.hasOrigLinkScheme Then
             ' A filename with a "\" part gets one extra "..\" level in front of the original link.
             If VB.InStr(curimageinfo.filename, "\") > 0 Then
-                var.SetStdVarVal(varset, var.VarNames.ORIG_REL_IMG_FILENAME, "..\" + rawfilename2)
+                var.SetStdVarVal(varset, var.PIC_ORIGFILENAME_LINK, "..\" + rawfilename2)
             Else
-                var.SetStdVarVal(varset, var.VarNames.ORIG_REL_IMG_FILENAME, rawfilename2)
+                var.SetStdVarVal(varset, var.PIC_ORIGFILENAME_LINK, rawfilename2)
             End If
         Else
-            var.ResetStdVar(varset, var.VarNames.ORIG_REL_IMG_FILENAME)
+            var.ResetStdVar(varset, var.PIC_ORIGFILENAME_LINK)
         End If
         ' When both sizes are -1 there is no scaled copy. The page links the source file directly,
         ' and pathname points at the original, so the size and file date below come from it.
@@ -68,16 +68,16 @@ Partial Module GenAlbum
             pathname = FileLib.ConcatPathname(dstpathname, relpicpathname)
         End If
 
-        var.SetStdVarVal(varset, var.VarNames.REL_IMG_FILENAME, FileLib.ConcatPathname(relpicdirname2, relpicpathname))
-        var.SetStdVarVal(varset, var.VarNames.IMG_FILENAME, BreakFilename(scaledimagename, init.curDAIni.PIC_FILENAME_BreakLen))
+        var.SetStdVarVal(varset, var.PIC_FULL_LINK, FileLib.ConcatPathname(relpicdirname2, relpicpathname))
+        var.SetStdVarVal(varset, var.PIC_FILENAME, BreakFilename(scaledimagename, init.curDAIni.PIC_FILENAME_BreakLen))
 
 
         If curimageinfo.addlink <> "" Then
             ' A link with ":" or a leading slash is used unchanged. Here WITH_SCHEME is set even
             ' when hasOrigLinkScheme is off.
             If VB.InStr(curimageinfo.addlink, ":") > 0 Or VB.Left(curimageinfo.addlink, 1) = "\" Or VB.Left(curimageinfo.addlink, 1) = "/" Then
-                var.SetStdVarVal(varset, var.VarNames.REL_IMG_ADDLINK, curimageinfo.addlink)
-                var.SetStdVarVal(varset, var.VarNames.REL_IMG_ADDLINK_WITH_SCHEME, curimageinfo.addlink)
+                var.SetStdVarVal(varset, var.PIC_ADDLINK, curimageinfo.addlink)
+                var.SetStdVarVal(varset, var.PIC_ORIGFILE_ADDLINK, curimageinfo.addlink)
             Else
                 addlink = curimageinfo.addlink
                 ' When the picture sits in a subfolder, one leading "../" or "..\" is removed,
@@ -91,12 +91,12 @@ Partial Module GenAlbum
                     rawfilename2 = "../" & rawfilename2
                 End If
                 FileLib.compressPath(rawfilename2)
-                var.SetStdVarVal(varset, var.VarNames.REL_IMG_ADDLINK, rawfilename2)
+                var.SetStdVarVal(varset, var.PIC_ADDLINK, rawfilename2)
 
                 If scaledpagescheme.hasOrigLinkScheme Then
-                    var.SetStdVarVal(varset, var.VarNames.REL_IMG_ADDLINK_WITH_SCHEME, rawfilename2)
+                    var.SetStdVarVal(varset, var.PIC_ORIGFILE_ADDLINK, rawfilename2)
                 Else
-                    var.ResetStdVar(varset, var.VarNames.REL_IMG_ADDLINK_WITH_SCHEME)
+                    var.ResetStdVar(varset, var.PIC_ORIGFILE_ADDLINK)
                 End If
 
             End If
@@ -107,17 +107,17 @@ Partial Module GenAlbum
             If VB.Len(curimageinfo.addlink) > 4 Then
                 addlinktype = UCase(VB.Right(curimageinfo.addlink, 4))
                 If addlinktype = ".AVI" Or addlinktype = ".MPG" Or addlinktype = ".MOV" Or addlinktype = ".3GP" Or addlinktype = ".WMV" Or addlinktype = ".MP4" Or addlinktype = ".FLV" Then
-                    var.SetStdVarVal(varset, var.VarNames.IMG_FILETYPE, "movie")
+                    var.SetStdVarVal(varset, var.PIC_ADDLINK_TARGETTYPE, "movie")
                 Else
-                    var.SetStdVarVal(varset, var.VarNames.IMG_FILETYPE, "doc")
+                    var.SetStdVarVal(varset, var.PIC_ADDLINK_TARGETTYPE, "doc")
                 End If
             Else
-                var.SetStdVarVal(varset, var.VarNames.IMG_FILETYPE, "doc")
+                var.SetStdVarVal(varset, var.PIC_ADDLINK_TARGETTYPE, "doc")
             End If
         Else
-            var.ResetStdVar(varset, var.VarNames.REL_IMG_ADDLINK)
-            var.ResetStdVar(varset, var.VarNames.IMG_FILETYPE)
-            var.ResetStdVar(varset, var.VarNames.REL_IMG_ADDLINK_WITH_SCHEME)
+            var.ResetStdVar(varset, var.PIC_ADDLINK)
+            var.ResetStdVar(varset, var.PIC_ADDLINK_TARGETTYPE)
+            var.ResetStdVar(varset, var.PIC_ORIGFILE_ADDLINK)
         End If
 
 
@@ -134,31 +134,31 @@ Partial Module GenAlbum
         End If
 
         If thumbnailimg_width <> 0 Then
-            var.SetStdVarVal(varset, var.VarNames.PREVTHUMBNAL_IMAGEWIDTH, Misc.StrInt(thumbnailimg_width, 0))
+            var.SetStdVarVal(varset, var.PIC_ORIGWIDTH, Misc.StrInt(thumbnailimg_width, 0))
         Else
-            var.ResetStdVar(varset, var.VarNames.PREVTHUMBNAL_IMAGEWIDTH)
+            var.ResetStdVar(varset, var.PIC_ORIGWIDTH)
         End If
         If thumbnailimg_height <> 0 Then
-            var.SetStdVarVal(varset, var.VarNames.PREVTHUMBNAL_IMAGEHEIGHT, Misc.StrInt(thumbnailimg_height, 0))
+            var.SetStdVarVal(varset, var.PIC_ORIGHEIGHT, Misc.StrInt(thumbnailimg_height, 0))
         Else
-            var.ResetStdVar(varset, var.VarNames.PREVTHUMBNAL_IMAGEHEIGHT)
+            var.ResetStdVar(varset, var.PIC_ORIGHEIGHT)
         End If
 
         If picimg_width <> 0 Then
-            var.SetStdVarVal(varset, var.VarNames.IMG_IMAGEWIDTH, Misc.StrInt(picimg_width, 0))
+            var.SetStdVarVal(varset, var.PIC_SCALEDWIDTH, Misc.StrInt(picimg_width, 0))
             ' HEIGHT_WITH_LINK is taken from the width, and WIDTH_WITH_LINK from the height, at
             ' two thirds. For example, a width of 1000 gives CInt(666.67) = 667.
-            var.SetStdVarVal(varset, var.VarNames.IMG_IMAGEHEIGHT_WITH_LINK, Misc.StrInt(CInt(picimg_width * 2 / 3), 0))
+            var.SetStdVarVal(varset, var.PIC_SCALEDWIDTH66, Misc.StrInt(CInt(picimg_width * 2 / 3), 0))
         Else
-            var.ResetStdVar(varset, var.VarNames.IMG_IMAGEWIDTH)
-            var.ResetStdVar(varset, var.VarNames.IMG_IMAGEHEIGHT_WITH_LINK)
+            var.ResetStdVar(varset, var.PIC_SCALEDWIDTH)
+            var.ResetStdVar(varset, var.PIC_SCALEDWIDTH66)
         End If
         If picimg_height <> 0 Then
-            var.SetStdVarVal(varset, var.VarNames.IMG_IMAGEHEIGHT, Misc.StrInt(picimg_height, 0))
-            var.SetStdVarVal(varset, var.VarNames.IMG_IMAGEWIDTH_WITH_LINK, Misc.StrInt(CInt(picimg_height * 2 / 3), 0))
+            var.SetStdVarVal(varset, var.PIC_SCALEDHEIGHT, Misc.StrInt(picimg_height, 0))
+            var.SetStdVarVal(varset, var.PIC_SCALEDHEIGHT66, Misc.StrInt(CInt(picimg_height * 2 / 3), 0))
         Else
-            var.ResetStdVar(varset, var.VarNames.IMG_IMAGEHEIGHT)
-            var.ResetStdVar(varset, var.VarNames.IMG_IMAGEWIDTH_WITH_LINK)
+            var.ResetStdVar(varset, var.PIC_SCALEDHEIGHT)
+            var.ResetStdVar(varset, var.PIC_SCALEDHEIGHT66)
         End If
 
         filedat = New FileLib.WIN32_FIND_DATA
@@ -166,55 +166,55 @@ Partial Module GenAlbum
         If FileLib.FileStat(pathname, filedat) Then
             FileLib.FileTimeToSystemTime(filedat.ftCreationTime, sta)
             ' The format is year-month-day, unlike the day.month.year used for the EXIF date.
-            var.SetStdVarVal(varset, var.VarNames.IMG_ATTRTIME, Misc.StrInt(sta.wYear, 4) + "-" + Misc.StrInt(sta.wMonth, 2) + "-" + Misc.StrInt(sta.wDay, 2) + "&nbsp;&nbsp;" + Misc.StrInt(sta.wHour, 2) + ":" + Misc.StrInt(sta.wMinute, 2) + ":" + Misc.StrInt(sta.wSecond, 2))
-            var.SetStdVarVal(varset, var.VarNames.IMG_FILESIZE, Misc.StrInt(filedat.nFileSizeLow, 0))
+            var.SetStdVarVal(varset, var.PIC_SCALEDFILECREATIONDATE, Misc.StrInt(sta.wYear, 4) + "-" + Misc.StrInt(sta.wMonth, 2) + "-" + Misc.StrInt(sta.wDay, 2) + "&nbsp;&nbsp;" + Misc.StrInt(sta.wHour, 2) + ":" + Misc.StrInt(sta.wMinute, 2) + ":" + Misc.StrInt(sta.wSecond, 2))
+            var.SetStdVarVal(varset, var.PIC_SCALEDSIZEBYTES, Misc.StrInt(filedat.nFileSizeLow, 0))
             ' This adds 512 and then rounds the division. For example, 1000 bytes gives
             ' CInt(1512/1024 = 1.48) = 1.
-            var.SetStdVarVal(varset, var.VarNames.IMG_FILESIZE_IN_Kb, Misc.StrInt(CInt((filedat.nFileSizeLow + 512) / 1024), 0))
+            var.SetStdVarVal(varset, var.PIC_SCALEDSIZEKBYTES, Misc.StrInt(CInt((filedat.nFileSizeLow + 512) / 1024), 0))
         Else
-            var.ResetStdVar(varset, var.VarNames.IMG_ATTRTIME)
-            var.ResetStdVar(varset, var.VarNames.IMG_FILESIZE)
-            var.ResetStdVar(varset, var.VarNames.IMG_FILESIZE_IN_Kb)
+            var.ResetStdVar(varset, var.PIC_SCALEDFILECREATIONDATE)
+            var.ResetStdVar(varset, var.PIC_SCALEDSIZEBYTES)
+            var.ResetStdVar(varset, var.PIC_SCALEDSIZEKBYTES)
         End If
 
 
         If curimageinfo.title <> "" Then
-            var.SetStdVarVal(varset, var.VarNames.IMG_TITLE, curimageinfo.title)
+            var.SetStdVarVal(varset, var.PIC_TITLE, curimageinfo.title)
         Else
-            var.ResetStdVar(varset, var.VarNames.IMG_TITLE)
+            var.ResetStdVar(varset, var.PIC_TITLE)
         End If
 
         If curimageinfo.desc <> "" Then
-            var.SetStdVarVal(varset, var.VarNames.IMG_DESC, curimageinfo.desc)
+            var.SetStdVarVal(varset, var.PIC_DESC, curimageinfo.desc)
         Else
-            var.ResetStdVar(varset, var.VarNames.IMG_DESC)
+            var.ResetStdVar(varset, var.PIC_DESC)
         End If
 
 
         If curimageinfo.rawfilename <> "" Then
-            var.SetStdVarVal(varset, var.VarNames.IMG_RAWFILENAME, BreakFilename(curimageinfo.rawfilename, init.curDAIni.PIC_FILENAME_WITHOUT_DATE_BreakLen))
+            var.SetStdVarVal(varset, var.PIC_FILENAME_WITHOUT_DATE, BreakFilename(curimageinfo.rawfilename, init.curDAIni.PIC_FILENAME_WITHOUT_DATE_BreakLen))
         Else
-            var.ResetStdVar(varset, var.VarNames.IMG_RAWFILENAME)
+            var.ResetStdVar(varset, var.PIC_FILENAME_WITHOUT_DATE)
         End If
 
         ' ImageIndex is zero-based, but the template shows a one-based number.
-        var.SetStdVarVal(varset, var.VarNames.IMG_INDEX, Misc.StrInt(ImageIndex + 1, 0))
+        var.SetStdVarVal(varset, var.PIC_INDEXNO, Misc.StrInt(ImageIndex + 1, 0))
 
         If curimageinfo.rotation <> 0 Then
-            var.SetStdVarVal(varset, var.VarNames.PREV_ROTVARIANT, Misc.StrInt(curimageinfo.rotation, 0))
+            var.SetStdVarVal(varset, var.PIC_ROTATION, Misc.StrInt(curimageinfo.rotation, 0))
         Else
-            var.ResetStdVar(varset, var.VarNames.PREV_ROTVARIANT)
+            var.ResetStdVar(varset, var.PIC_ROTATION)
         End If
 
         If curimageinfo.qual <> 0 Then
-            var.SetStdVarVal(varset, var.VarNames.PREV_QUALVARIANT, Misc.StrInt(curimageinfo.qual, 0))
+            var.SetStdVarVal(varset, var.PIC_QUALITY, Misc.StrInt(curimageinfo.qual, 0))
         Else
-            var.ResetStdVar(varset, var.VarNames.PREV_QUALVARIANT)
+            var.ResetStdVar(varset, var.PIC_QUALITY)
         End If
         If curimageinfo.orig <> 0 Then
-            var.SetStdVarVal(varset, var.VarNames.PREV_ORIGVARIANT, Misc.StrInt(curimageinfo.orig, 0))
+            var.SetStdVarVal(varset, var.PIC_ORIGINALITY, Misc.StrInt(curimageinfo.orig, 0))
         Else
-            var.ResetStdVar(varset, var.VarNames.PREV_ORIGVARIANT)
+            var.ResetStdVar(varset, var.PIC_ORIGINALITY)
         End If
 
 
@@ -226,113 +226,113 @@ Partial Module GenAlbum
 
         ' The link adds relpicdirname2 and relthumbnaildirname2 in front. The size is read from
         ' dstpathname plus the shorter path.
-        var.SetStdVarVal(varset, var.VarNames.THUMBNAIL_IMG_FILENAME, FileLib.ConcatPathname(relpicdirname2, FileLib.ConcatPathname(relthumbnaildirname2, relpicpathname)))
+        var.SetStdVarVal(varset, var.PIC_THUMBNAIL_LINK, FileLib.ConcatPathname(relpicdirname2, FileLib.ConcatPathname(relthumbnaildirname2, relpicpathname)))
 
         If ImgLib.ImgLib_GetFileImageSize(-2, dstpathname + relpicpathname, width, height) = 1 Then
-            var.SetStdVarVal(varset, var.VarNames.THUMBNAIL_IMAGEWIDTH, Misc.StrInt(width, 0))
-            var.SetStdVarVal(varset, var.VarNames.THUMBNAIL_IMAGEHEIGHT, Misc.StrInt(height, 0))
+            var.SetStdVarVal(varset, var.PIC_THUMBNAILWIDTH, Misc.StrInt(width, 0))
+            var.SetStdVarVal(varset, var.PIC_THUMBNAILHEIGHT, Misc.StrInt(height, 0))
         Else
-            var.ResetStdVar(varset, var.VarNames.THUMBNAIL_IMAGEWIDTH)
-            var.ResetStdVar(varset, var.VarNames.THUMBNAIL_IMAGEHEIGHT)
+            var.ResetStdVar(varset, var.PIC_THUMBNAILWIDTH)
+            var.ResetStdVar(varset, var.PIC_THUMBNAILHEIGHT)
         End If
 
         ' All EXIF and GPS variables are reset first. A field missing from this picture then stays
         ' undefined, and the set calls below only need to handle present values.
         exifrec = New exif.ExifRecord
-        var.ResetStdVar(varset, var.VarNames.HAS_EXIF_DATA)
-        var.ResetStdVar(varset, var.VarNames.CAMERA_MANUFACTURER)
-        var.ResetStdVar(varset, var.VarNames.CAMERA_MODEL)
-        var.ResetStdVar(varset, var.VarNames.EXIF_TAKEDATE)
-        var.ResetStdVar(varset, var.VarNames.EXIF_WIDTH)
-        var.ResetStdVar(varset, var.VarNames.EXIF_FLASH_INFO)
-        var.ResetStdVar(varset, var.VarNames.EXIF_HEIGHT)
-        var.ResetStdVar(varset, var.VarNames.EXIF_EXPOSURE_TIME)
-        var.ResetStdVar(varset, var.VarNames.EXIF_ISO_SPEED_VAL)
-        var.ResetStdVar(varset, var.VarNames.EXIF_FNUMBER)
-        var.ResetStdVar(varset, var.VarNames.EXIF_FOCAL_LENGTH)
+        var.ResetStdVar(varset, var.PIC_EXIF)
+        var.ResetStdVar(varset, var.PIC_EXIF_MAKE)
+        var.ResetStdVar(varset, var.PIC_EXIF_MODEL)
+        var.ResetStdVar(varset, var.PIC_EXIF_DATE)
+        var.ResetStdVar(varset, var.PIC_EXIF_WIDTH)
+        var.ResetStdVar(varset, var.PIC_EXIF_FLASH)
+        var.ResetStdVar(varset, var.PIC_EXIF_HEIGHT)
+        var.ResetStdVar(varset, var.PIC_EXIF_EXPOSURE)
+        var.ResetStdVar(varset, var.PIC_EXIF_ISO)
+        var.ResetStdVar(varset, var.PIC_EXIF_FNUMBER)
+        var.ResetStdVar(varset, var.PIC_EXIF_FOCALLENGTH)
 
-        var.ResetStdVar(varset, var.VarNames.GPS_LATITUDE_DEG)
-        var.ResetStdVar(varset, var.VarNames.GPS_LONGITUDE_DEG)
-        var.ResetStdVar(varset, var.VarNames.GPS_ALTITUDE)
-        var.ResetStdVar(varset, var.VarNames.GPS_LATITUDE_DEC)
-        var.ResetStdVar(varset, var.VarNames.GPS_LONGITUDE_DEC)
+        var.ResetStdVar(varset, var.PIC_EXIF_GPSLATITUDE)
+        var.ResetStdVar(varset, var.PIC_EXIF_GPSLONGITUDE)
+        var.ResetStdVar(varset, var.PIC_EXIF_GPSALTITUDE)
+        var.ResetStdVar(varset, var.PIC_GPSLATITUDE)
+        var.ResetStdVar(varset, var.PIC_GPSLONGITUDE)
 
 
         exifavail = False
         ' EXIF is read from the source file s, not from the scaled copy.
         If exif.GetExifData(s, exifrec) Then
             exifavail = True
-            var.SetStdVarVal(varset, var.VarNames.HAS_EXIF_DATA, "TRUE")
+            var.SetStdVarVal(varset, var.PIC_EXIF, "TRUE")
         Else
             exifavail = False
         End If
 
         If exifavail Then
             If exifrec.make <> "" Then
-                var.SetStdVarVal(varset, var.VarNames.CAMERA_MANUFACTURER, exifrec.make)
+                var.SetStdVarVal(varset, var.PIC_EXIF_MAKE, exifrec.make)
             End If
             If exifrec.model <> "" Then
-                var.SetStdVarVal(varset, var.VarNames.CAMERA_MODEL, exifrec.model)
+                var.SetStdVarVal(varset, var.PIC_EXIF_MODEL, exifrec.model)
             End If
             If exifrec.model <> "" Then
-                var.SetStdVarVal(varset, var.VarNames.CAMERA_MODEL, exifrec.model)
+                var.SetStdVarVal(varset, var.PIC_EXIF_MODEL, exifrec.model)
             End If
 
 
             If exifrec.validdate Then
                 d = exifrec.date_.day_ + "." + exifrec.date_.month_ + "." + exifrec.date_.year_ + "&nbsp;&nbsp;"
                 d = d + exifrec.date_.hours + ":" + exifrec.date_.minutes + ":" + exifrec.date_.seconds
-                var.SetStdVarVal(varset, var.VarNames.EXIF_TAKEDATE, d)
+                var.SetStdVarVal(varset, var.PIC_EXIF_DATE, d)
             End If
             If exifrec.exifImageWidth <> "" Then
-                var.SetStdVarVal(varset, var.VarNames.EXIF_WIDTH, exifrec.exifImageWidth)
+                var.SetStdVarVal(varset, var.PIC_EXIF_WIDTH, exifrec.exifImageWidth)
             End If
             If exifrec.exifImageHeight <> "" Then
-                var.SetStdVarVal(varset, var.VarNames.EXIF_HEIGHT, exifrec.exifImageHeight)
+                var.SetStdVarVal(varset, var.PIC_EXIF_HEIGHT, exifrec.exifImageHeight)
             End If
 
             If exifrec.exposureTime <> "" Then
-                var.SetStdVarVal(varset, var.VarNames.EXIF_EXPOSURE_TIME, exifrec.exposureTime)
+                var.SetStdVarVal(varset, var.PIC_EXIF_EXPOSURE, exifrec.exposureTime)
             End If
 
             If exifrec.isoSpeedRatings <> "" Then
-                var.SetStdVarVal(varset, var.VarNames.EXIF_ISO_SPEED_VAL, exifrec.isoSpeedRatings)
+                var.SetStdVarVal(varset, var.PIC_EXIF_ISO, exifrec.isoSpeedRatings)
             End If
 
             If exifrec.fnumber <> "" Then
-                var.SetStdVarVal(varset, var.VarNames.EXIF_FNUMBER, exifrec.fnumber)
+                var.SetStdVarVal(varset, var.PIC_EXIF_FNUMBER, exifrec.fnumber)
             End If
 
             If exifrec.flash <> "" Then
-                var.SetStdVarVal(varset, var.VarNames.EXIF_FLASH_INFO, exifrec.flash)
+                var.SetStdVarVal(varset, var.PIC_EXIF_FLASH, exifrec.flash)
             End If
 
             If exifrec.focalLength <> "" Then
-                var.SetStdVarVal(varset, var.VarNames.EXIF_FOCAL_LENGTH, exifrec.focalLength)
+                var.SetStdVarVal(varset, var.PIC_EXIF_FOCALLENGTH, exifrec.focalLength)
             End If
 
             If exifrec.gps_latitude_deg <> "" Then
-                var.SetStdVarVal(varset, var.VarNames.GPS_LATITUDE_DEG, exifrec.gps_latitude_deg)
+                var.SetStdVarVal(varset, var.PIC_EXIF_GPSLATITUDE, exifrec.gps_latitude_deg)
             End If
             If exifrec.gps_longitude_deg <> "" Then
-                var.SetStdVarVal(varset, var.VarNames.GPS_LONGITUDE_DEG, exifrec.gps_longitude_deg)
+                var.SetStdVarVal(varset, var.PIC_EXIF_GPSLONGITUDE, exifrec.gps_longitude_deg)
             End If
             If exifrec.GPSAltitude <> "" Then
-                var.SetStdVarVal(varset, var.VarNames.GPS_ALTITUDE, exifrec.GPSAltitude)
+                var.SetStdVarVal(varset, var.PIC_EXIF_GPSALTITUDE, exifrec.GPSAltitude)
             End If
             If exifrec.gps_latitude_dec <> "" Then
-                var.SetStdVarVal(varset, var.VarNames.GPS_LATITUDE_DEC, exifrec.gps_latitude_dec)
+                var.SetStdVarVal(varset, var.PIC_GPSLATITUDE, exifrec.gps_latitude_dec)
             End If
             If exifrec.gps_longitude_dec <> "" Then
-                var.SetStdVarVal(varset, var.VarNames.GPS_LONGITUDE_DEC, exifrec.gps_longitude_dec)
+                var.SetStdVarVal(varset, var.PIC_GPSLONGITUDE, exifrec.gps_longitude_dec)
             End If
         End If
 
         ' This must follow the EXIF block. The EXIF take date wins. The file name date is used
         ' only when takedatefromfilename is set. Otherwise the variable stays undefined.
-        var.ResetStdVar(varset, var.VarNames.ACTUAL_IMG_DATE_TXT)
-        If var.IsStdVarDefined(varset, var.VarNames.EXIF_TAKEDATE) Then
-            var.SetStdVarVal(varset, var.VarNames.ACTUAL_IMG_DATE_TXT, var.GetStdVarVal(varset, var.VarNames.EXIF_TAKEDATE))
+        var.ResetStdVar(varset, var.PIC_DATE)
+        If var.IsStdVarDefined(varset, var.PIC_EXIF_DATE) Then
+            var.SetStdVarVal(varset, var.PIC_DATE, var.GetStdVarVal(varset, var.PIC_EXIF_DATE))
         ElseIf curimageinfo.takedatefromfilename Then
 
             f2 = GetRawfilenameWithDate(curimageinfo.filename)
@@ -344,7 +344,7 @@ Partial Module GenAlbum
                 ' "dd.MM.yyyy&nbsp;&nbsp;HH:mm:ss".
                 d = VB.Mid(f2, 7, 2) + "." + VB.Mid(f2, 5, 2) + "." + VB.Mid(f2, 1, 4) + "&nbsp;&nbsp;"
                 d = d + VB.Mid(f2, 10, 2) + ":" + VB.Mid(f2, 12, 2) + ":" + VB.Mid(f2, 14, 2)
-                var.SetStdVarVal(varset, var.VarNames.ACTUAL_IMG_DATE_TXT, d)
+                var.SetStdVarVal(varset, var.PIC_DATE, d)
             End If
         End If
 

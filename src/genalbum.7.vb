@@ -467,13 +467,13 @@ Partial Module GenAlbum
         ret = 0
         m = imageinfos(cur_imageindex).filename
         dstfile = dstdir & m
-        SetStdVarVal(varset, StdVariables.PicTitle, GetImageInfoSubstTitle(imageinfos(cur_imageindex), cur_imageindex, max_imageindex))
+        SetStdVarVal(varset, PIC_TITLE, GetImageInfoSubstTitle(imageinfos(cur_imageindex), cur_imageindex, max_imageindex))
         actdesc = ""
         pathinfo = genpathinfo
         pathinfo.pathname.dst = ConcatPathname(ConcatPathname(genpathinfo.pathname.dst, specialCase), imagedirname)
 
         For i = 1 To albumscheme.actpageschemecount
-            If albumscheme.pageschemes(i).type = T_AlbumPageScheme.TypeEnum.Picture Then
+            If albumscheme.pageschemes(i).type = Schemetype_pic Then
                 ' The page number counts across schemes, with cur_schemeindex taken as 1-based.
                 ' Scheme 2 with 10 images at index 3 is page 13. On abort, 1 is returned before
                 ' any further page is written.
@@ -484,8 +484,6 @@ Partial Module GenAlbum
                 End If
                 SetPageSchemeVars(varset, albumscheme.pageschemes(i), pathinfo)
                 dstfile = EvalPicturePageName(imageinfos(cur_imageindex), albumscheme, albumscheme.pageschemes(i).varindex)
-                ' ShouldPageBeGenerated sees ActualPage as "undefined". The real path is set only
-                ' for a page that is written.
                 actpage = "undefined"
                 next_actpage = ""
                 prev_actpage = ""
@@ -498,27 +496,25 @@ Partial Module GenAlbum
                     ' Add TITLE and DESCRIPTION FOR PREV PICTURE
                     SplitPath(EvalPicturePageName(imageinfos(cur_imageindex - 1), albumscheme, albumscheme.pageschemes(i).varindex), actdesc, prev_actpage)
                     prev_actpage = ConcatPathname(EvalRelLink(specialCase, actdesc), prev_actpage)
-                    SetStdVarVal(varset, StdVariables.PreviousActualPage, prev_actpage)
+                    SetStdVarVal(varset, CUR_PREVPAGE_LINK, prev_actpage)
                     prevdesc = GetImageInfoSubstTitle(imageinfos(cur_imageindex - 1), cur_imageindex - 1, max_imageindex)
-                    SetStdVarVal(varset, StdVariables.PreviousActualDescription, prevdesc)
+                    SetStdVarVal(varset, CUR_PREVTITLE, prevdesc)
                 Else
-                    ResetStdVar(varset, StdVariables.PreviousActualPage)
-                    ResetStdVar(varset, StdVariables.PreviousActualDescription)
+                    ResetStdVar(varset, CUR_PREVPAGE_LINK)
+                    ResetStdVar(varset, CUR_PREVTITLE)
                 End If
                 If cur_imageindex < max_imageindex - 1 Then
                     ' Add TITLE and DESCRIPTION FOR NEXT PICTURE
                     SplitPath(EvalPicturePageName(imageinfos(cur_imageindex + 1), albumscheme, albumscheme.pageschemes(i).varindex), actdesc, next_actpage)
                     next_actpage = ConcatPathname(EvalRelLink(specialCase, actdesc), next_actpage)
-                    SetStdVarVal(varset, StdVariables.NextActualPage, next_actpage)
+                    SetStdVarVal(varset, CUR_NEXTPAGE_LINK, next_actpage)
                     nextdesc = GetImageInfoSubstTitle(imageinfos(cur_imageindex + 1), cur_imageindex + 1, max_imageindex)
-                    SetStdVarVal(varset, StdVariables.NextActualDescription, nextdesc)
+                    SetStdVarVal(varset, CUR_NEXTTITLE, nextdesc)
                 Else
-                    ResetStdVar(varset, StdVariables.NextActualPage)
-                    ResetStdVar(varset, StdVariables.NextActualDescription)
+                    ResetStdVar(varset, CUR_NEXTPAGE_LINK)
+                    ResetStdVar(varset, CUR_NEXTTITLE)
                 End If
 
-                SetStdVarVal(varset, StdVariables.ActualPage, actpage)
-                SetStdVarVal(varset, StdVariables.PageType, "Index")
                 If ShouldPageBeGenerated(varset, albumscheme.pageschemes(i)) Then
                     actpage = dstdir & dstfile
                     ' Each entry holds the directory and the file name separated by a tab.

@@ -342,7 +342,6 @@ Module init
 	Dim stoplistlines(maxstoplistlines) As String
 	Dim maxstoplistindex As Integer
 
-	Private Declare Function CreateMutex Lib "kernel32" Alias "CreateMutexA" (ByVal lpMutexAttributes As Integer, ByVal bInitialOwner As Integer, ByVal lpName As String) As Integer
 
 	Sub DigiAlbumInitGlobVars()
 		curDAIni = New DAIni
@@ -356,13 +355,13 @@ Module init
 		dir_ = "etc\"
 		' The existence test is relative to the current directory, while the stored path is built
 		' on the home directory.
-		If Not IsFileDir(dir_) Then
+		If Not IsFileDir(CurDir() & "\" & dir_) Then
 			dir_ = "..\etc\"
 		End If
 		DigiAlbumHomeEtcDir = DigiAlbumHomeDir & dir_
 
 		dir_ = "doc\"
-		If Not IsFileDir(dir_) Then
+		If Not IsFileDir(CurDir() & "\" & dir_) Then
 			dir_ = "..\doc\"
 		End If
 		DigiAlbumDocDir = DigiAlbumHomeDir & dir_

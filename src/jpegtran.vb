@@ -37,4 +37,25 @@ Module jpegtran
     ' int JT_Rotate(const char *SourceFile, const char *DestFile, int degrees);
     Public Declare Function JT_Rotate Lib "jpegtran.dll" Alias "_JT_Rotate@12" (ByVal source_file As String, ByVal dest_file As String, ByVal degrees As Integer) As Integer
 
+    ''' <summary>
+    ''' Turns the JPEG in place without loss by 90, -90 or 180 degrees: jpegtran writes a temporary
+    ''' copy that then replaces the file. Like FileLib's CopyFile it returns True on error.
+    ''' </summary>
+    Public Function RotateJPEGFile(ByVal filename As String, ByVal rotation As Integer) As Boolean
+        Dim tmpfile As String = filename & ".rot.tmp"
+        Dim result As Integer
+        If rotation <> 90 And rotation <> -90 And rotation <> 180 And rotation <> 270 Then
+            Log.Write("RotateJPEGFile: Ungültige Drehung " & StrInt(rotation) & " für '" & filename & "'")
+            Return True
+        End If
+        result = JT_Rotate(filename, tmpfile, rotation)
+        If result <> JTE_OK Then
+            Log.Write("RotateJPEGFile: Fehler " & StrInt(result) & " beim Drehen von '" & filename & "'")
+            DeleteFile(tmpfile)
+            Return True
+        End If
+        DeleteFile(filename)
+        Return MoveFile(tmpfile, filename)
+    End Function
+
 End Module

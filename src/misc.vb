@@ -23,8 +23,6 @@ Module Misc
         Return Ktemp
     End Function
 
-    Declare Function GetTickCount Lib "kernel32" Alias "GetTickCount" _
-() As Integer
 
 
     ''' <summary>
