@@ -159,7 +159,7 @@ Friend Class DA_Desc
 			FinalFilename = TextTab2AddLink.Text
 		End If
 		Try
-			System.Diagnostics.Process.Start(FinalFilename)
+			ShellOpen.Start(FinalFilename)
 		Catch excpt As System.ComponentModel.Win32Exception
 			MsgBox("Fehler: " & excpt.Message)
 		End Try
@@ -281,7 +281,7 @@ L0:
 		' An empty viewer setting or "$$$" opens the file with its shell association. Otherwise
 		' "$1" in the command is replaced by the full path.
 		If tmpstr = "$$$" Or tmpstr = "" Then
-			System.Diagnostics.Process.Start(curDigiAlbum.AddDescImagePath & DigiAlbumDirDscIniFile.Image)
+			ShellOpen.Start(curDigiAlbum.AddDescImagePath & DigiAlbumDirDscIniFile.Image)
 			Exit Sub
 		End If
 		If tmpstr <> "" And DigiAlbumDirDscIniFile.Image <> "" Then
@@ -360,7 +360,7 @@ L0:
 		path = curDigiAlbum.AddDescImagePath & CurImageList.FileNodes(curDigiAlbum.AddDescImageIndex)
 		tmpstr = curDAIni.ExtViewer
 		If tmpstr = "" Or tmpstr = "$$$" Then
-			System.Diagnostics.Process.Start(path)
+			ShellOpen.Start(path)
 			Exit Sub
 		End If
 		tmpstr = ReplaceString(tmpstr, "$1", path)
@@ -852,7 +852,7 @@ L0:
 		If curDigiAlbumHTMLPath <> "" Then
 			tmpfn = curDigiAlbumHTMLPath & "\" & "index" & curDAIni.GenHTMLExt
 			If FileLib.FileExists(tmpfn) Then
-				System.Diagnostics.Process.Start(curDigiAlbumHTMLPath & "\" & "index" & curDAIni.GenHTMLExt)
+				ShellOpen.Start(curDigiAlbumHTMLPath & "\" & "index" & curDAIni.GenHTMLExt)
 			Else
                 MsgBox("""" & curDigiAlbumHTMLPath & "\" & "index" & curDAIni.GenHTMLExt & """ not found!")
 			End If

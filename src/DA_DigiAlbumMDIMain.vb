@@ -147,7 +147,7 @@ Friend Class DA_DigiAlbumMDIMain
     End Sub
     Private Sub do_help()
         ' Opens the help file through its shell file association.
-        System.Diagnostics.Process.Start(DigiAlbumDocDir & "digialbum.chm")
+        ShellOpen.Start(DigiAlbumDocDir & "digialbum.chm")
     End Sub
     Private Sub do_adddesc()
 

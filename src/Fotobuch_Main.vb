@@ -72,7 +72,7 @@ Module fotobuch_main
             fontBrush.Dispose()
             If first_dstfilename <> "" Then
                 ' Opens the first saved page with the program registered for .jpg files.
-                System.Diagnostics.Process.Start(first_dstfilename)
+                ShellOpen.Start(first_dstfilename)
             End If
         End Sub
 
@@ -123,7 +123,7 @@ Module fotobuch_main
             ' draw in between.
             ImgLib_DeleteBitmap(dst_img)
             System.Console.WriteLine("fertig")
-            If debug_flag Then System.Diagnostics.Process.Start(dst_filename)      ' open viewer
+            If debug_flag Then ShellOpen.Start(dst_filename)      ' open viewer
 
             ' set first_dstfilename for later viewing
             If first_dstfilename = "" Then first_dstfilename = dst_filename

@@ -127,7 +127,7 @@ Partial Module GenAlbum
         Else
             If GenAlbumParam.indexmode = False Then
                 ' index.htm is opened from dstrootpath itself, not from the generated root folder.
-                Process.Start(theGenAlbumParam.dstrootpath & "index.htm")
+                ShellOpen.Start(theGenAlbumParam.dstrootpath & "index.htm")
             End If
         End If
 
@@ -242,7 +242,7 @@ Partial Module GenAlbum
         fWait(i)
 
         Try
-            Process.Start(pdfoutputfile)
+            ShellOpen.Start(pdfoutputfile)
         Catch ex As Exception
             MsgBox("Fehler bei der Erzeugung bzw. Anzeige von " & pdfoutputfile & ": " & ex.Message)
         End Try

@@ -42,7 +42,6 @@ Module ImgLib
     Public Const ILU_SCALE_MITCHELL As Short = &H2609s
 
     Declare Sub ImgLib_GetVersionInternal Lib "imgdll.dll" Alias "_ImgLib_GetVersion@4" (ByVal lpVersionAdr As String)
-    Declare Function ImgLib_GetFileImageType Lib "imgdll.dll" Alias "_ImgLib_GetFileImageType@4" (ByVal filename As String) As Integer
 
     Declare Function ImgLib_ConvertImage Lib "imgdll.dll" _
             Alias "_ImgLib_ConvertImage@16" ( _
@@ -51,11 +50,6 @@ Module ImgLib
                     ByVal dest_img_type As Integer, _
                     ByVal dest_file As String) As Integer
 
-    Declare Function ImgLib_LoadImage Lib "imgdll.dll" _
-			Alias "_ImgLib_LoadImage@12" ( _
-					ByVal source_img_type As Integer, _
-					ByVal source_file As String, _
-					ByRef errorcode As Integer) As Integer
 
     Declare Function ImgLib_SaveImageWithStandardOptions Lib "imgdll.dll" _
          Alias "_ImgLib_SaveImageWithStandardOptions@12" ( _
@@ -63,26 +57,14 @@ Module ImgLib
                  ByVal dest_img_type As Integer, _
                  ByVal dest_file As String) As Integer
 
-    Declare Function ImgLib_SaveImageAsJpeg Lib "imgdll.dll" _
-           Alias "_ImgLib_SaveImageAsJpeg@12" ( _
-                    ByVal img As Integer, _
-                    ByVal dest_file As String, _
-                    ByVal quality As Integer) As Integer
 
     ''' <summary>
     ''' Bitmaps from ImgLib_CreateBitmap are released here. The code in this module treats handle 0
     ''' as no bitmap.
     ''' </summary>
-    Declare Sub ImgLib_DeleteBitmap Lib "imgdll.dll" _
-           Alias "_ImgLib_DeleteBitmap@4" ( _
-                    ByVal img As Integer)
 
     '/* Get some info */
-    Declare Sub ImgLib_GetImageSize Lib "imgdll.dll" Alias "_ImgLib_GetImageSize@12" (ByVal img As Integer, ByRef width As Integer, ByRef height As Integer)
-    Declare Function ImgLib_GetFileImageSize Lib "imgdll.dll" Alias "_ImgLib_GetFileImageSize@16" (ByVal source_img_type As Integer, ByVal source_file As String, ByRef width As Integer, ByRef height As Integer) As Integer
 
-    Declare Sub ImgLib_FillBitmap Lib "imgdll.dll" Alias "_ImgLib_FillBitmap@16" _
-            (ByVal img As Integer, ByVal r As Integer, ByVal g As Integer, ByVal b As Integer)
 
     Public Structure T_RGB
         Dim r As Short
@@ -90,31 +72,17 @@ Module ImgLib
         Dim b As Short
     End Structure
 
-    Declare Function ImgLib_CreateBitmap Lib "imgdll.dll" Alias "_ImgLib_CreateBitmap@8" _
-            (ByVal width As Integer, ByVal height As Integer) As Integer
 
     'int ImgLib_SetPixel(int img, int x, int y, int r, int g, int b);
-    Declare Function ImgLib_SetPixel Lib "imgdll.dll" Alias "_ImgLib_SetPixel@24" _
-            (ByVal img As Integer, ByVal x As Integer, ByVal y As Integer, ByVal r As Integer, ByVal g As Integer, ByVal b As Integer) As Integer
 
-    Declare Function ImgLib_GetPixel Lib "imgdll.dll" Alias "_ImgLib_GetPixel@24" _
-            (ByVal img As Integer, ByVal x As Integer, ByVal y As Integer, ByRef r As Integer, ByRef g As Integer, ByRef b As Integer) As Integer
 
     ' int ImgLib_LinearDownScaleCopy(int src_img, int dst_img, int dst_xoffset, int dst_yoffset, int dst_width, int dst_height);
 
-    Declare Function ImgLib_LinearDownScaleCopy Lib "imgdll.dll" Alias "_ImgLib_LinearDownScaleCopy@24" _
-            (ByVal src_img As Integer, ByVal dst_img As Integer, ByVal dst_xoffset As Integer, ByVal dst_yoffset As Integer, ByVal dst_width As Integer, ByVal dst_height As Integer) As Integer
-
-    Declare Function ImgLib_ScaleCopy Lib "imgdll.dll" Alias "_ImgLib_ScaleCopy@12" _
-            (ByVal src_img As Integer, _
-             ByVal dst_img As Integer, _
-             ByVal filter_Renamed As Integer) As Integer
 
 
-    Declare Function ImgLib_CompareFiles Lib "imgdll.dll" Alias "_ImgLib_CompareFiles@8" (ByVal file1 As String, ByVal file2 As String) As Integer
+
 
     'short ImgLib_RotateCopy(int src_img, int *dst_img, int degree);
-    Declare Function ImgLib_RotateCopy Lib "imgdll.dll" Alias "_ImgLib_RotateCopy@12" (ByVal src_img As Integer, ByRef dst_img As Integer, ByVal degree As Integer) As Short
     ''' <summary>
     ''' Same NUL-terminated buffer pattern as JT_GetVersion.
     ''' </summary>

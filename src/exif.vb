@@ -50,23 +50,9 @@ Module exif
     ''' </summary>
     Public Declare Sub ExifLib_GetVersionInternal Lib "exifdll.dll" Alias "_ExifLib_GetVersion@4" (ByVal lpVersionAdr As String)
 
-    Public Declare Function ExifLib_DumpInfoToFile Lib "exifdll.dll" Alias "_ExifLib_DumpInfoToFile@8" _
-        (ByVal lpExifFileName As String, _
-         ByVal lpOutputname As String) As Integer
 
-    Public Declare Function ExifLib_DumpInfoToAdr Lib "exifdll.dll" Alias "_ExifLib_DumpInfoToAdr@12" _
-        (ByVal lpExifFileName As String, _
-         ByVal lpOutputAdr As String, _
-         ByVal lOutputLen As Integer) As Integer
 
-    Public Declare Function ExifLib_AdjustDateTimeInternal Lib "exifdll.dll" Alias "_ExifLib_AdjustDateTime@12" _
-        (ByVal lpExifFileName As String, _
-         ByVal lOffsetInSec As Integer, _
-         ByVal lpNewDateTimeString As String) As Integer
 
-    Public Declare Function ExifLib_AdjustOrientationInternal Lib "exifdll.dll" Alias "_ExifLib_AdjustOrientation@8" _
-        (ByVal lpExifFileName As String, _
-         ByVal lNewOrientation As Integer) As Integer
 
     ''' <summary>
     ''' The version text is read into a 100-character NUL buffer and cut at the first NUL.

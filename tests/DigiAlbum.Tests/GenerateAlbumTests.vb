@@ -1,0 +1,37 @@
+Public Class GenerateAlbumTests
+    <Fact>
+    Public Sub GenWritesPagesThumbnailsAndScaledPictures()
+        Dim dir As String = TestPictures.NewTempDir()
+        Dim src As String = Path.Combine(dir, "bilder")
+        Dim dst As String = Path.Combine(dir, "web")
+        Directory.CreateDirectory(dst)
+        TestPictures.WriteExifJpeg(Path.Combine(src, "a.jpg"), 1200, 900, "2013:07:14 10:20:30")
+        TestPictures.WritePicture(Path.Combine(src, "b_hoch.jpg"), 600, 900)
+        TestPictures.WritePicture(Path.Combine(src, "c.png"), 1600, 1000, Drawing.Imaging.ImageFormat.Png)
+        File.WriteAllText(Path.Combine(src, "b_hoch.dsc"), "[Title]" & vbLf & "Der Turm" & vbLf & "[Description]" & vbLf & "Blick vom Turm" & vbLf)
+        TestPictures.WritePicture(Path.Combine(src, "Ausflug", "d.jpg"), 800, 600)
+
+        ProgramRun.Run("/GEN " & TestPictures.WriteAlbum(dir, src, dst))
+
+        Dim root As String = Path.Combine(dst, "_digialbum_")
+        Assert.Contains("_digialbum_/index.htm", File.ReadAllText(Path.Combine(dst, "index.htm")))
+        Dim index As String = File.ReadAllText(Path.Combine(root, "index.htm"))
+        Assert.Contains("<img src=""_160x120_/a.jpg"" width=""160"" height=""120""", index)
+        Assert.Contains("<img src=""_160x120_/b_hoch.jpg"" width=""80"" height=""120""", index)
+        Assert.Contains("href=""Ausflug/index.htm""", index)
+        Assert.Equal(New Drawing.Size(800, 600), TestPictures.PictureSize(Path.Combine(root, "_800x600_", "a.jpg")))
+        Assert.Equal(New Drawing.Size(400, 600), TestPictures.PictureSize(Path.Combine(root, "_800x600_", "b_hoch.jpg")))
+        Assert.Equal(New Drawing.Size(800, 500), TestPictures.PictureSize(Path.Combine(root, "_800x600_", "c.png.jpg")))
+        Assert.True(File.Exists(Path.Combine(root, "Ausflug", "index.htm")))
+
+        Dim page As String = File.ReadAllText(Path.Combine(root, "_800x600_", "b_hoch.jpg_picture.htm"))
+        Assert.Contains("<h1>Der Turm (2/3)</h1>", page)
+        Assert.Contains("Blick vom Turm", page)
+        Assert.Contains("href=""a.jpg_picture.htm""", page)
+        Assert.Contains("href=""c.png_picture.htm""", page)
+        Assert.Contains("href=""../index.htm""", page)
+        Dim exifPage As String = File.ReadAllText(Path.Combine(root, "_800x600_", "a.jpg_picture.htm"))
+        Assert.Contains("Testkamera Modell X", exifPage)
+        Assert.Contains("1/250 s", exifPage)
+    End Sub
+End Class
