@@ -565,7 +565,7 @@ L0:
 			imd = curDigiAlbum.AddDescImagePath & CurImageList.FileNodes(curDigiAlbum.AddDescImageIndex)
 		End If
 		
-		Image1.Image = System.Drawing.Image.FromFile(imd)
+		Image1.Image = System.Drawing.Image.FromFile(Replace(imd, "\", "/"))
 L0: 
 	End Sub
 	

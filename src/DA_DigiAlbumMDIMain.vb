@@ -212,6 +212,7 @@ Friend Class DA_DigiAlbumMDIMain
     ''' </summary>
     Public Function do_indexprint_work() As Integer
 
+        init.curDigiAlbum.indexMode = True
         GenAlbumParam.CheckAndFillFromCurAlbum()
 
         BackgroundWorker_IndexPrint = New System.ComponentModel.BackgroundWorker

@@ -556,7 +556,7 @@ Partial Friend Class DA_EditAlbumConfig
 
         imgf = albumscheme.dir_ & "\" & albumscheme.previewimage
         On Error GoTo L0
-        imageControl.Image = System.Drawing.Image.FromFile(imgf)
+        imageControl.Image = System.Drawing.Image.FromFile(Replace(imgf, "\", "/"))
         Exit Sub
 L0:     imageControl.Image = Nothing
     End Sub
