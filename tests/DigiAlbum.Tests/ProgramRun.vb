@@ -1,3 +1,5 @@
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Starts the built digialbum.exe under Mono as a user would: from its own folder, with
 ''' MONO_IOMAP=all, on the display of the test run, and waits for it to end.

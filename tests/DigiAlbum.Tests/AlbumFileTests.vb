@@ -1,0 +1,49 @@
+Imports DigiAlbum
+
+Public Class AlbumFileTests
+    <Fact>
+    Public Sub RecentListKeepsOrderAndLimitAcrossARestart()
+        Dim app As String = "DigiAlbumTest" & Guid.NewGuid().ToString("N")
+        Try
+            Dim menu As New Windows.Forms.ToolStripMenuItem("Datei")
+            Dim list As New MruList(app, menu, 3)
+            list.Add("a.digialbum")
+            list.Add("b.digialbum")
+            list.Add("c.digialbum")
+            list.Add("a.digialbum")
+            list.Add("d.digialbum")
+            list.Remove("c.digialbum")
+            Assert.Equal(2, menu.DropDownItems.Count)
+
+            Dim again As New MruList(app, New Windows.Forms.ToolStripMenuItem("Datei"), 3)
+            Assert.Equal("d.digialbum", again.GetEntry(1))
+            Assert.Equal("a.digialbum", again.GetEntry(2))
+            Assert.Equal("", again.GetEntry(3))
+        Finally
+            Interaction.DeleteSetting(app)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SaveQuestionRuleComparesTheAlbumWithItsFile()
+        ProgramRun.InitInProcess()
+        Dim dir As String = TestPictures.NewTempDir()
+        Dim own As String = Path.Combine(dir, "urlaub.digialbum")
+        Dim tmp As String = Path.Combine(dir, "tmpproj.digialbum")
+        Dim album As New Album
+        album.setFilePath(own)
+        album.Albumname = "Urlaub"
+        album.Save()
+
+        Dim loaded As New Album
+        loaded.setFilePath(own)
+        loaded.Read()
+        loaded.setFilePath(tmp)
+        loaded.Save()
+        Assert.Equal(0, ImgLib.ImgLib_CompareFiles(tmp, own))
+
+        loaded.Albumname = "Urlaub 2014"
+        loaded.Save()
+        Assert.NotEqual(0, ImgLib.ImgLib_CompareFiles(tmp, own))
+    End Sub
+End Class
