@@ -381,6 +381,9 @@ Module init
 	<STAThread()> _
 	Sub main()
 		Dim mainwindow As New DA_DigiAlbumMDIMain
+		' The window handle is made before Load, which starts the command-line work: Mono marshals
+		' the workers' calls to this window only once its handle exists.
+		Dim hwnd As IntPtr = mainwindow.Handle
 		mainwindow.ShowDialog()
 	End Sub
 	Sub DigiAlbumInit()

@@ -35,7 +35,6 @@ Module jpegtran
     Public Declare Sub JT_GetVersionInternal Lib "jpegtran.dll" Alias "_JT_GetVersion@4" (ByVal lpVersionAdr As String)
 
     ' int JT_Rotate(const char *SourceFile, const char *DestFile, int degrees);
-    Public Declare Function JT_Rotate Lib "jpegtran.dll" Alias "_JT_Rotate@12" (ByVal source_file As String, ByVal dest_file As String, ByVal degrees As Integer) As Integer
 
     ''' <summary>
     ''' Turns the JPEG in place without loss by 90, -90 or 180 degrees: jpegtran writes a temporary
