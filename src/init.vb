@@ -170,6 +170,7 @@ Module init
 			dstrootpath = curDigiAlbum.GenAlbumDestPath
 			minqual = curDigiAlbum.GenAlbumMinQual
 			minorig = curDigiAlbum.GenAlbumMinOrig
+			DigiAlbumConfigs.updateCurrentAlbumConfigIndex(curDigiAlbum.GenHTMLConfigName)
 			' Album configs are numbered from 1; an index below 1 falls back to the first.
 			If DigiAlbumConfigs.getCurrentAlbumConfigIndex() < 1 Then
 				DigiAlbumConfigs.setCurrentAlbumConfigIndex(1)
