@@ -695,7 +695,7 @@ L0:
 			curDigiAlbum.RotateLoslessAtOriginalLocation = rot
 		End If
 		' Lossless rotation runs only with the checkbox on, a nonzero rotation and the extension
-		' ".jpg" in any case. If it fails, 0 is saved as the rotation.
+		' ".jpg" in any case. If it succeeds, 0 is saved as the rotation.
 		If (curDigiAlbum.RotateLoslessAtOriginalLocation) And (DigiAlbumImageDscIniFile.Rotation <> 0) And (LCase(tmpfltypestr) = ".jpg") Then
 			' Image.FromFile keeps the file open until the image is disposed, so the shown picture
 			' is released before RotateJPEGFile rewrites the original.

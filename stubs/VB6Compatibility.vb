@@ -64,7 +64,8 @@ Namespace Global.Microsoft.VisualBasic.Compatibility.VB6
     ''' <summary>
     ''' The folder list: the folders from the root down to Path (DirList -n .. -1, -1 being Path),
     ''' then Path's subfolders (DirList 0 ..). A double click opens the folder; setting Path raises
-    ''' Change and throws for a folder that does not exist.
+    ''' Change and throws for a folder that does not exist. Paths are given with "\" as the program
+    ''' expects them (Mono's MONO_IOMAP resolves them).
     ''' </summary>
     Public Class DirListBox
         Inherits ListBox
@@ -75,9 +76,13 @@ Namespace Global.Microsoft.VisualBasic.Compatibility.VB6
         Private m_parents As New List(Of String)
         Private m_subdirs As New List(Of String)
 
+        Private Shared Function ProgramPath(ByVal p As String) As String
+            Return p.Replace(System.IO.Path.DirectorySeparatorChar, "\"c)
+        End Function
+
         Public Property Path() As String
             Get
-                Return m_path
+                Return ProgramPath(m_path)
             End Get
             Set(ByVal value As String)
                 Dim full As String = System.IO.Path.GetFullPath(value.Replace("\"c, System.IO.Path.DirectorySeparatorChar))
@@ -119,8 +124,8 @@ Namespace Global.Microsoft.VisualBasic.Compatibility.VB6
 
         Public ReadOnly Property DirList(ByVal index As Integer) As String
             Get
-                If index < 0 Then Return m_parents(m_parents.Count + index)
-                Return m_subdirs(index)
+                If index < 0 Then Return ProgramPath(m_parents(m_parents.Count + index))
+                Return ProgramPath(m_subdirs(index))
             End Get
         End Property
 
@@ -163,7 +168,7 @@ Namespace Global.Microsoft.VisualBasic.Compatibility.VB6
             End Get
             Set(ByVal value As String)
                 For i As Integer = 0 To Items.Count - 1
-                    If LCase(Microsoft.VisualBasic.Left(CStr(Items(i)), 1)) = LCase(Microsoft.VisualBasic.Left(value, 1)) Then
+                    If LCase(Microsoft.VisualBasic.Left(CStr(Items(i)), 1)).Replace("/", "\") = LCase(Microsoft.VisualBasic.Left(value, 1)).Replace("/", "\") Then
                         SelectedIndex = i
                         Exit Property
                     End If

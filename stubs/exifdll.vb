@@ -158,7 +158,8 @@ Partial Module exif
     End Function
 
     ' The dump of the known tags, "" for a JPEG without EXIF data; Nothing when the file can't be read.
-    Private Function DumpExif(ByVal filename As String) As String
+    ' The file form puts the tag's group before each line: "[EXIF] Make = 'Canon'".
+    Private Function DumpExif(ByVal filename As String, ByVal withGroup As Boolean) As String
         Dim block As ExifBlock
         Try
             block = ReadExifBlock(filename)
@@ -171,13 +172,15 @@ Partial Module exif
         Dim sb As New StringBuilder
         For Each tag As ExifTag In block.Tags
             Dim name As String = TagName(tag)
-            If name <> "" Then sb.Append(name & " = '" & TagValue(block, tag) & "'" & vbLf)
+            If name = "" Then Continue For
+            If withGroup Then sb.Append(If(tag.IsGps, "[GPS] ", "[EXIF] "))
+            sb.Append(name & " = '" & TagValue(block, tag) & "'" & vbLf)
         Next
         Return sb.ToString()
     End Function
 
     Public Function ExifLib_DumpInfoToAdr(ByVal lpExifFileName As String, ByRef lpOutputAdr As String, ByVal lOutputLen As Integer) As Integer
-        Dim text As String = DumpExif(lpExifFileName)
+        Dim text As String = DumpExif(lpExifFileName, False)
         If text Is Nothing Then Return 1
         If text.Length > lOutputLen - 1 Then text = text.Substring(0, lOutputLen - 1)
         lpOutputAdr = text & Chr(0)
@@ -185,7 +188,7 @@ Partial Module exif
     End Function
 
     Public Function ExifLib_DumpInfoToFile(ByVal lpExifFileName As String, ByVal lpOutputname As String) As Integer
-        Dim text As String = DumpExif(lpExifFileName)
+        Dim text As String = DumpExif(lpExifFileName, True)
         If text Is Nothing Then Return 1
         File.WriteAllText(lpOutputname, text)
         Return 0
