@@ -894,7 +894,7 @@ L0:
         End If
         If fbd.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' Subfolders are stored relative to the picture folder.
-            ListBoxXLinks.Items.Add(EvalRelLink(curDigiAlbum.AddDescImagePath, fbd.SelectedPath))
+            ListBoxXLinks.Items.Add(EvalRelLink(curDigiAlbum.AddDescImagePath, Replace(fbd.SelectedPath, "/", "\")))
         End If
     End Sub
 

@@ -391,7 +391,7 @@ ende:
 
             Dim subchapterscreatedcount As Integer
             SetIndexMainPageVars(varset, DigiAlbumSchemes(theGenAlbumParam.config.mainschemeindex), "")
-            SetStdVarVal(varset, 21, ConvHref(Mid(RemoveTailPathSeparator(genpathinfo.pathname.src), InStrRev(RemoveTailPathSeparator(genpathinfo.pathname.src), "") + 1)))
+            SetStdVarVal(varset, 21, ConvHref(Mid(RemoveTailPathSeparator(genpathinfo.pathname.src), InStrRev(RemoveTailPathSeparator(genpathinfo.pathname.src), "\") + 1)))
             Dim suppresskonstindexpage = False
             ' In pdf mode the index pages are not written up front. They are written after the
             ' picture pages below, so they can reflect the subchapters created there.

@@ -10,6 +10,8 @@ Public Class GenerateAlbumTests
         TestPictures.WritePicture(Path.Combine(src, "c.png"), 1600, 1000, Drawing.Imaging.ImageFormat.Png)
         File.WriteAllText(Path.Combine(src, "b_hoch.dsc"), "[Title]" & vbLf & "Der Turm" & vbLf & "[Description]" & vbLf & "Blick vom Turm" & vbLf)
         TestPictures.WritePicture(Path.Combine(src, "Ausflug", "d.jpg"), 800, 600)
+        File.WriteAllText(Path.Combine(src, "a.dsc"), "[AddLink]" & vbLf & "film.mov" & vbLf)
+        File.WriteAllText(Path.Combine(src, "film.mov"), "Film")
 
         ProgramRun.Run("/GEN " & TestPictures.WriteAlbum(dir, src, dst))
 
@@ -33,5 +35,32 @@ Public Class GenerateAlbumTests
         Dim exifPage As String = File.ReadAllText(Path.Combine(root, "_800x600_", "a.jpg_picture.htm"))
         Assert.Contains("Testkamera Modell X", exifPage)
         Assert.Contains("1/250 s", exifPage)
+        Dim addLink As String = Text.RegularExpressions.Regex.Match(exifPage, "<a href=""([^""]*)"">Zusätzliche Datei").Groups(1).Value
+        Assert.EndsWith("film.mov", addLink)
+        Assert.True(File.Exists(Path.Combine(root, "_800x600_", addLink)))
+    End Sub
+
+    <Fact>
+    Public Sub SchemePageShowsEachChaptersFolderName()
+        Dim dir As String = TestPictures.NewTempDir()
+        Dim home As String = Path.Combine(dir, "home")
+        Dim etc As String = Path.Combine(home, ".config", "DigiAlbum", "2.50", "etc")
+        FileIO.FileSystem.CopyDirectory(Path.Combine(ProgramRun.ProgramDir, "etc"), etc)
+        Dim index As String = Path.Combine(etc, "de", "scheme_Standard", "index.ini")
+        File.WriteAllText(index, File.ReadAllText(index).Replace("<h1>$(CHAPTER_TITLE)</h1>", "<h1>$(CHAPTER_TITLE)</h1>DIRKEY=[$(CHAPTER_DIRKEY)]"))
+        Dim src As String = Path.Combine(dir, "bilder")
+        Dim dst As String = Path.Combine(dir, "web")
+        Directory.CreateDirectory(dst)
+        TestPictures.WritePicture(Path.Combine(src, "a.jpg"), 640, 480)
+        TestPictures.WritePicture(Path.Combine(src, "Urlaub", "u.jpg"), 640, 480)
+        TestPictures.WritePicture(Path.Combine(src, "zweiter", "z.jpg"), 640, 480)
+        File.WriteAllText(Path.Combine(src, "_digialbum_.dsc"), "[XLinks]" & vbCrLf & "zweiter" & vbCrLf)
+
+        ProgramRun.Run("/GEN " & TestPictures.WriteAlbum(dir, src, dst), home:=home)
+
+        Dim root As String = Path.Combine(dst, "_digialbum_")
+        Assert.Contains("DIRKEY=[bilder]", File.ReadAllText(Path.Combine(root, "index.htm")))
+        Assert.Contains("DIRKEY=[Urlaub]", File.ReadAllText(Path.Combine(root, "Urlaub", "index.htm")))
+        Assert.Contains("DIRKEY=[zweiter]", File.ReadAllText(Path.Combine(root, "$_00_zweiter", "index.htm")))
     End Sub
 End Class

@@ -27,12 +27,12 @@ Public Module ProgramRun
     ''' </summary>
     Public ReadOnly UserHome As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "da_home_" & Guid.NewGuid().ToString("N"))).FullName
 
-    Public Function Run(ByVal arguments As String, Optional ByVal timeoutSeconds As Integer = 120) As Integer
+    Public Function Run(ByVal arguments As String, Optional ByVal timeoutSeconds As Integer = 120, Optional ByVal home As String = Nothing) As Integer
         Dim info As New ProcessStartInfo("mono", "digialbum.exe " & arguments)
         info.WorkingDirectory = ProgramDir
         info.UseShellExecute = False
         info.EnvironmentVariables("MONO_IOMAP") = "all"
-        info.EnvironmentVariables("HOME") = UserHome
+        info.EnvironmentVariables("HOME") = If(home, UserHome)
         Using p As Process = Process.Start(info)
             If Not p.WaitForExit(timeoutSeconds * 1000) Then
                 p.Kill()

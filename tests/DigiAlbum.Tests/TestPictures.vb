@@ -105,12 +105,12 @@ Public Module TestPictures
     End Function
 
     ''' <summary>
-    ''' An album file as the program writes it; folders end in "\" as the dialogs store them.
+    ''' An album file as the program writes it; folders are written with "\" as the dialogs store them.
     ''' </summary>
     Public Function WriteAlbum(ByVal dir As String, ByVal src As String, ByVal dst As String, Optional ByVal config As String = "Standard") As String
         Dim file As String = Path.Combine(dir, "test.digialbum")
-        IO.File.WriteAllText(file, "[Albumname]" & vbLf & "Testalbum" & vbLf & "[GenHTMLSourcePath]" & vbLf & src & "\" & vbLf &
-                             "[GenHTMLDestPath]" & vbLf & dst & "\" & vbLf & "[GenHTMLConfigName]" & vbLf & config & vbLf)
+        IO.File.WriteAllText(file, "[Albumname]" & vbLf & "Testalbum" & vbLf & "[GenHTMLSourcePath]" & vbLf & src.Replace("/", "\") & "\" & vbLf &
+                             "[GenHTMLDestPath]" & vbLf & dst.Replace("/", "\") & "\" & vbLf & "[GenHTMLConfigName]" & vbLf & config & vbLf)
         Return file
     End Function
 
