@@ -375,7 +375,7 @@ L0:
 		If resetImageindex Then
 			curDigiAlbum.AddDescImageIndex = 0
 		End If
-		' The drive letter is combined with the directory entry after its first two characters.
+		' The path is the folder the directory list shows.
 		' The path always ends in "\", because file names are appended to it directly.
 		curDigiAlbum.AddDescImagePath = Dir1.DirList(Dir1.DirListIndex)
 		If VB.Right(curDigiAlbum.AddDescImagePath, 1) <> "\" Then

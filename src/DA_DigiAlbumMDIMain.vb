@@ -207,8 +207,7 @@ Friend Class DA_DigiAlbumMDIMain
     End Function
 
     ''' <summary>
-    ''' Runs the same GenerateAlbum as do_genalbum_work. Index mode was set on curDigiAlbum by
-    ''' StartGenAlbumDialog(True).
+    ''' Runs the same GenerateAlbum as do_genalbum_work, after setting index mode on curDigiAlbum.
     ''' </summary>
     Public Function do_indexprint_work() As Integer
 

@@ -11,9 +11,7 @@ Friend Class DA_ExifAdjustDateTime
 	''' </summary>
 	Sub UpdatePath()
 		
-		' The drive letter comes from the drive list and the rest from the DirList entry after its
-		' first two characters. For example, drive "c:" and "C:\Photos\Trip" give
-		' "c:\Photos\Trip".
+		' The path is the folder the directory list shows, for example "C:\Photos\Trip".
 		init.curDigiAlbum.ExifAdjustDateTimePath = Dir1.DirList(Dir1.DirListIndex)
 		
 	End Sub

@@ -27,9 +27,7 @@ Partial Friend Class DA_GenAlbum
             Exit Sub
         End If
         formHandler = True
-        ' Builds the path from the drive letter of the drive list and the folder part of the
-        ' directory list, which drops its first two characters (the drive and colon). For example,
-        ' drive item "d: [DATA]" and directory "d:\Fotos\2010" give "d:\Fotos\2010".
+        ' The path is the folder the directory list shows, for example "d:\Fotos\2010".
         curDigiAlbum.GenAlbumSourcePath = Dir1.DirList(Dir1.DirListIndex)
         ' A drive root already ends in a backslash, so only non-root folders get one added, and
         ' "d:\" never becomes "d:\\".

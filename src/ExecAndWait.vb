@@ -9,8 +9,6 @@ Module ExecAndWait
     Private Const STILL_ACTIVE = &H103
     Private Const INFINITE = &HFFFF
 
-    ' Fuer den Aufruf von ZipProject
-
     ' Fuer SetThreadPriority
     Public Const THREAD_BASE_PRIORITY_MIN As Short = -2
     'This constant is a bit misleading. Threads should be given base 

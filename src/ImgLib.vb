@@ -57,15 +57,6 @@ Module ImgLib
                  ByVal dest_img_type As Integer, _
                  ByVal dest_file As String) As Integer
 
-
-    ''' <summary>
-    ''' Bitmaps from ImgLib_CreateBitmap are released here. The code in this module treats handle 0
-    ''' as no bitmap.
-    ''' </summary>
-
-    '/* Get some info */
-
-
     Public Structure T_RGB
         Dim r As Short
         Dim g As Short

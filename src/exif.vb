@@ -50,10 +50,6 @@ Module exif
     ''' </summary>
     Public Declare Sub ExifLib_GetVersionInternal Lib "exifdll.dll" Alias "_ExifLib_GetVersion@4" (ByVal lpVersionAdr As String)
 
-
-
-
-
     ''' <summary>
     ''' The version text is read into a 100-character NUL buffer and cut at the first NUL.
     ''' </summary>

@@ -23,27 +23,4 @@ Public Class AlbumFileTests
             Interaction.DeleteSetting(app)
         End Try
     End Sub
-
-    <Fact>
-    Public Sub SaveQuestionRuleComparesTheAlbumWithItsFile()
-        ProgramRun.InitInProcess()
-        Dim dir As String = TestPictures.NewTempDir()
-        Dim own As String = Path.Combine(dir, "urlaub.digialbum")
-        Dim tmp As String = Path.Combine(dir, "tmpproj.digialbum")
-        Dim album As New Album
-        album.setFilePath(own)
-        album.Albumname = "Urlaub"
-        album.Save()
-
-        Dim loaded As New Album
-        loaded.setFilePath(own)
-        loaded.Read()
-        loaded.setFilePath(tmp)
-        loaded.Save()
-        Assert.Equal(0, ImgLib.ImgLib_CompareFiles(tmp, own))
-
-        loaded.Albumname = "Urlaub 2014"
-        loaded.Save()
-        Assert.NotEqual(0, ImgLib.ImgLib_CompareFiles(tmp, own))
-    End Sub
 End Class

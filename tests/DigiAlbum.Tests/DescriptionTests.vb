@@ -33,7 +33,10 @@ Public Class DescriptionTests
         Assert.False(jpegtran.RotateJPEGFile(file, 90))
         Assert.Equal(New Drawing.Size(48, 64), TestPictures.PictureSize(file))
         Assert.False(jpegtran.RotateJPEGFile(file, 180))
-        Assert.Equal(New Drawing.Size(48, 64), TestPictures.PictureSize(file))
+        ' The orange top-left quarter lies top-right after 90° and bottom-left after 180° more.
+        Using turned As New Drawing.Bitmap(file)
+            Assert.True(turned.GetPixel(12, 48).R > turned.GetPixel(12, 48).B)
+        End Using
         Assert.True(jpegtran.RotateJPEGFile(Path.Combine(dir, "fehlt.jpg"), 90))
         Assert.True(jpegtran.RotateJPEGFile(file, 45))
     End Sub
