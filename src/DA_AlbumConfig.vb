@@ -43,6 +43,7 @@ Module DA_AlbumConfig
         Shared Sub clone(ByRef dst As T_AlbumConfig, ByVal src As T_AlbumConfig)
             Dim ss As Integer
             dst = src ' does not work with arrays
+            dst.scaledSchemes = CType(src.scaledSchemes.Clone(), T_ScaledAlbumScheme())
             For ss = 1 To maxscaledschemes
                 T_ScaledAlbumScheme.clone(dst.scaledSchemes(ss), src.scaledSchemes(ss))
             Next
@@ -122,7 +123,8 @@ Module DA_AlbumConfig
 
             ' File nodes count from 0 while configurations count from 1, which is why a separate
             ' counter is kept.
-            For i = 0 To (actPhotoConfigFileNodes.curFileNodeCount - 1)
+            ' Files beyond MaxAlbumConfigs are not read.
+            For i = 0 To (Math.Min(actPhotoConfigFileNodes.curFileNodeCount, MaxAlbumConfigs) - 1)
                 actAlbumConfigCount = (actAlbumConfigCount + 1)
                 ' A True result means the file could not be read, and End then stops the whole
                 ' program.
@@ -159,15 +161,20 @@ Module DA_AlbumConfig
             ' A .bak copy is kept before the file is removed.
             FileLib.CopyFile(filename, filename + ".bak")
             i = FileLib.DeleteFile(filename)
+            ' A file that is still there could not be deleted, so the list keeps its entry.
+            If FileLib.FileExists(filename) Then Exit Sub
             ' Later entries move down one slot to close the gap. The old last slot keeps a stale
             ' copy beyond the new count.
             For i = getCurrentAlbumConfigIndex() To (actAlbumConfigCount - 1)
                 digiAlbumConfigs(i) = digiAlbumConfigs(i + 1)
             Next i
             actAlbumConfigCount = (actAlbumConfigCount - 1)
-            ' When the last entry was deleted, the one before it is selected.
+            ' When the last entry was deleted, the one before it is selected, else the one that
+            ' moved into its slot.
             If (getCurrentAlbumConfigIndex() > actAlbumConfigCount) Then
                 setCurrentAlbumConfigIndex(getCurrentAlbumConfigIndex() - 1)
+            Else
+                setCurrentAlbumConfigIndex(getCurrentAlbumConfigIndex())
             End If
         End Sub
 

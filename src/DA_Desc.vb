@@ -501,6 +501,7 @@ L0:
 			Combo1.SelectedIndex = -1
 		End If
 		formHandler = False
+		If Image1.Image IsNot Nothing Then Image1.Image.Dispose()
 		Image1.Image = Nothing
 		
 		' An index outside the list, including an empty folder, clears every picture field and
@@ -699,10 +700,12 @@ L0:
 		If (curDigiAlbum.RotateLoslessAtOriginalLocation) And (DigiAlbumImageDscIniFile.Rotation <> 0) And (LCase(tmpfltypestr) = ".jpg") Then
 			' Image.FromFile keeps the file open until the image is disposed, so the shown picture
 			' is released before RotateJPEGFile rewrites the original.
-			Image1.Image.Dispose()
+			If Image1.Image IsNot Nothing Then Image1.Image.Dispose()
 			tmpfn = curDigiAlbum.AddDescImagePath & CurImageList.FileNodes(ImageIndex)
 			If Not RotateJPEGFile(tmpfn, DigiAlbumImageDscIniFile.Rotation) Then
 				DigiAlbumImageDscIniFile.Rotation = 0
+				' The form shows no rotation either, so a later save does not turn the file again.
+				PutDscExtInfoToForm(DigiAlbumImageDscIniFile.Quality, DigiAlbumImageDscIniFile.Originality, 0, -1, TextTab2AddLink.Text)
 			End If
 		End If
 		i = DigiAlbumImageDscIniFile.Save()

@@ -307,7 +307,8 @@ Friend Class DA_DigiAlbumMDIMain
     End Sub
 
     Private Sub mnuFEnd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFEnd.Click
-
+        ' End skips FormClosing, so the album is checked and saved here first.
+        checksave_album()
         End
     End Sub
 

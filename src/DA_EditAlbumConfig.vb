@@ -31,7 +31,6 @@ Partial Friend Class DA_EditAlbumConfig
         Dim int_ptr As Short
         Dim str_val As String
 
-        If formHandler Then Exit Sub
         formHandler = True
         str_val = ComboImageWidth.Text
         int_ptr = convertPixelSizeStringToInteger(str_val, True)
@@ -59,7 +58,6 @@ Partial Friend Class DA_EditAlbumConfig
         Dim int_ptr As Short
         Dim str_val As String
 
-        If formHandler Then Exit Sub
         formHandler = True
         str_val = ComboImageHeight.Text
         int_ptr = convertPixelSizeStringToInteger(str_val, True)
@@ -478,8 +476,8 @@ Partial Friend Class DA_EditAlbumConfig
         EditAlbumConfig.scaledSchemes(curScaledSchemeIndex).imgsetting.imageBackColor.r = 0
         EditAlbumConfig.scaledSchemes(curScaledSchemeIndex).imgsetting.imageBackColor.g = 0
         EditAlbumConfig.scaledSchemes(curScaledSchemeIndex).imgsetting.imageBackColor.b = 0
-        ' Val of an empty box gives 0, so a blanked quality field is stored as 0.
-        EditAlbumConfig.scaledSchemes(curScaledSchemeIndex).imgsetting.imagequality = CInt(Val(TextImageQuality.Text))
+        ' Kept within the scroll bar's 1..100; Val of an empty box gives 0, which is stored as 1.
+        EditAlbumConfig.scaledSchemes(curScaledSchemeIndex).imgsetting.imagequality = Math.Max(1, Math.Min(100, CInt(Val(TextImageQuality.Text))))
 
         ' RemoveAt drops the selection, so the previous row index is kept and selected again after
         ' the row text is rebuilt with the new sizes.

@@ -175,12 +175,11 @@ Friend Class DA_ExifAdjustDateTime
 		If formHandler Then Exit Sub
 		formHandler = True
 		
-		Dim value As Short
+		Dim value As Double
 		
 		' Val reads the leading number and gives 0 for empty or non-numeric text. A fraction is
-		' rounded on conversion to Short, and text beyond the Short range throws OverflowException
-		' before the clamp.
-		value = Val(TextEADay.Text)
+		' rounded before the clamp.
+		value = Math.Round(Val(TextEADay.Text))
 		
 		If value < 0 Then value = 0
 		If value > 30 Then value = 30
@@ -198,9 +197,9 @@ Friend Class DA_ExifAdjustDateTime
 		If formHandler Then Exit Sub
 		formHandler = True
 		
-		Dim value As Short
+		Dim value As Double
 		
-		value = Val(TextEAHour.Text)
+		value = Math.Round(Val(TextEAHour.Text))
 		
 		If value < 0 Then value = 0
 		If value > 23 Then value = 23
@@ -216,9 +215,9 @@ Friend Class DA_ExifAdjustDateTime
 		If formHandler Then Exit Sub
 		formHandler = True
 		
-		Dim value As Short
+		Dim value As Double
 		
-		value = Val(TextEAMin.Text)
+		value = Math.Round(Val(TextEAMin.Text))
 		
 		If value < 0 Then value = 0
 		If value > 59 Then value = 59
@@ -234,9 +233,9 @@ Friend Class DA_ExifAdjustDateTime
 		If formHandler Then Exit Sub
 		formHandler = True
 		
-		Dim value As Short
+		Dim value As Double
 		
-		value = Val(TextEAWeek.Text)
+		value = Math.Round(Val(TextEAWeek.Text))
 		
 		If value < 0 Then value = 0
 		If value > 53 Then value = 53
@@ -252,9 +251,9 @@ Friend Class DA_ExifAdjustDateTime
 		If formHandler Then Exit Sub
 		formHandler = True
 		
-		Dim value As Short
+		Dim value As Double
 		
-		value = Val(TextEASec.Text)
+		value = Math.Round(Val(TextEASec.Text))
 		
 		If value < 0 Then value = 0
 		If value > 59 Then value = 59
@@ -270,9 +269,9 @@ Friend Class DA_ExifAdjustDateTime
 		If formHandler Then Exit Sub
 		formHandler = True
 		
-		Dim value As Short
+		Dim value As Double
 		
-		value = Val(TextEAYear.Text)
+		value = Math.Round(Val(TextEAYear.Text))
 		
 		If value < 0 Then value = 0
 		If value > 99 Then value = 99

@@ -77,15 +77,15 @@ Partial Friend Class DA_GenAlbum
 
         curDigiAlbum.indexprint_background_color_rgb = TextBox_IP_BG_RGB.Text
         curDigiAlbum.indexprint_font_color_rgb = TextBox_IP_FC_RGB.Text
-        curDigiAlbum.indexprint_dst_width = CInt(TextBox_IP_PW.Text)
-        curDigiAlbum.indexprint_dst_height = CInt(TextBox_IP_PH.Text)
-        curDigiAlbum.indexprint_image_border = CInt(TextBox_IP_IB.Text)
-        curDigiAlbum.indexprint_rel_dst_to_src = CInt(TextBox_IP_PPP.Text)
+        curDigiAlbum.indexprint_dst_width = CInt(Val(TextBox_IP_PW.Text))
+        curDigiAlbum.indexprint_dst_height = CInt(Val(TextBox_IP_PH.Text))
+        curDigiAlbum.indexprint_image_border = CInt(Val(TextBox_IP_IB.Text))
+        curDigiAlbum.indexprint_rel_dst_to_src = CInt(Val(TextBox_IP_PPP.Text))
 
-        curDigiAlbum.indexprint_fontsize_pagination = CInt(TextBox_IP_FP_PN.Text)
-        curDigiAlbum.indexprint_fontsize_chaptertitle = CInt(TextBox_IP_FP_CT.Text)
-        curDigiAlbum.indexprint_fontsize_chapterdesc = CInt(TextBox_IP_FP_CD.Text)
-        curDigiAlbum.indexprint_fontsize_imagedesc = CInt(TextBox_IP_FP_ID.Text)
+        curDigiAlbum.indexprint_fontsize_pagination = CInt(Val(TextBox_IP_FP_PN.Text))
+        curDigiAlbum.indexprint_fontsize_chaptertitle = CInt(Val(TextBox_IP_FP_CT.Text))
+        curDigiAlbum.indexprint_fontsize_chapterdesc = CInt(Val(TextBox_IP_FP_CD.Text))
+        curDigiAlbum.indexprint_fontsize_imagedesc = CInt(Val(TextBox_IP_FP_ID.Text))
 
         ' inform the user (Developer) ...
         If (curDAIni.GenDebug > 0) Then

@@ -23,6 +23,24 @@ Public Module ProgramRun
     End Sub
 
     ''' <summary>
+    ''' The program's state for a generation or a dialog in this process: its settings, schemes and
+    ''' configurations from the shipped etc folder, and an album on the given folders.
+    ''' </summary>
+    Public Sub InitWithShippedEtc(ByVal src As String, ByVal dst As String)
+        InitInProcess()
+        DigiAlbum.init.DigiAlbumEtcDir = Path.Combine(ProgramDir, "etc") & "/"
+        DigiAlbum.init.curDAIni.setFilePath(DigiAlbum.init.DigiAlbumEtcDir & "digialbum.ini")
+        DigiAlbum.init.curDAIni.Read()
+        DigiAlbum.init.DigiAlbumConfigDir = DigiAlbum.init.DigiAlbumEtcDir & "de/"
+        DigiAlbum.var.GlobVarVals.Initialize()
+        DigiAlbum.var.InitNames()
+        DigiAlbum.init.curDigiAlbum = New DigiAlbum.Album
+        DigiAlbum.init.curDigiAlbum.GenAlbumSourcePath = src & "\"
+        DigiAlbum.init.curDigiAlbum.GenAlbumDestPath = dst & "\"
+        DigiAlbum.init.ReadAlbumSchemeAndConfigs()
+    End Sub
+
+    ''' <summary>
     ''' A home folder of this test run, so the program's per-user data starts fresh.
     ''' </summary>
     Public ReadOnly UserHome As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "da_home_" & Guid.NewGuid().ToString("N"))).FullName
