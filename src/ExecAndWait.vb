@@ -34,6 +34,8 @@ Module ExecAndWait
         Dim lExitCode As Integer
         ' Polls the exit code every 100 ms while it reports STILL_ACTIVE, then returns that exit
         ' code.
+        ' -1 stays when no exit code can be had, as for the -1 of a failed exec.
+        lExitCode = -1
         lCurrProc = OpenProcess(PROCESS_ALL_ACCESS, 0, lProgID)
         Call GetExitCodeProcess(lCurrProc, lExitCode)
         Do While lExitCode = STILL_ACTIVE

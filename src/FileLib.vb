@@ -341,7 +341,7 @@ CatchException:
     ''' <param name="FullFilePath">voller Dateiname</param>
     ''' <returns>Attribute siehe FILE_ATTRIBUTE_*-Konstanten</returns>
     ''' <remarks>maximaler Lese-Attribute-Wert</remarks>
-    Public Function GetAttributes(ByVal FullFilePath As String) As Short
+    Public Function GetAttributes(ByVal FullFilePath As String) As Integer
         ' GetFileAttributes returns -1 when the attributes cannot be read, so -1 here means
         ' failure, not a set of flags.
         Return GetFileAttributes(FullFilePath)
@@ -538,8 +538,9 @@ Catchcode:
                 End If
             End If
         Catch ex As Exception
-            ' On failure the list is left as it was and the function still returns 0.
+            ' On failure the list is left as it was and the function returns -1.
             log.write("ReadDirNodes: " & ex.Message)
+            ReadDirNodes = -1
             Exit Function
         End Try
         For Each thenode In nodes

@@ -27,8 +27,8 @@ Public Class T_IniFile
     Dim readok As Boolean = False
 
     Private Sub Initialize(ByVal maxkeys As Integer)
-        ' Gives maxkeys + 1 slots (indices 0 to maxkeys). AddKey writes past the end once they are
-        ' all used.
+        ' Gives maxkeys + 1 slots (indices 0 to maxkeys). AddKey grows the array once they are all
+        ' used.
         ReDim keyvals(maxkeys)
         maxKeyCount = maxkeys
         curKeyCount = 0
@@ -42,6 +42,7 @@ Public Class T_IniFile
 
     ' INT T_IniFile_AddKey(T_IniFile* self, T_STRING newkey, T_STRING newval);
     Private Sub AddKey(ByRef newkey As String, ByRef newval As String)
+        If curKeyCount > UBound(keyvals) Then ReDim Preserve keyvals(curKeyCount)
         keyvals(curKeyCount).key = newkey
         keyvals(curKeyCount).val = newval
         curKeyCount = curKeyCount + 1

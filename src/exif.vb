@@ -348,32 +348,43 @@ Module exif
 
         new_deg_string = ""
 
-        ' Needs three space-separated parts, each as "raw=value", and only the text after "=" is
-        ' used. For example, "47=47 30=30 36=36" returns 47 + 30/60 + 36/3600 = 47.51 and writes
-        ' "47° 30′ 36′′".
+        ' Needs two or three space-separated parts, each as "raw=value", and only the text after
+        ' "=" is used. For example, "47=47 30=30 36=36" returns 47 + 30/60 + 36/3600 = 47.51 and
+        ' writes "47° 30′ 36′′".
         G = arr(0)
 
         arr1 = G.Split("="c)
-        ' Double.Parse follows the current culture. The dot is turned into a comma so the value
-        ' parses where the comma is the decimal separator.
+        ' The text shows a decimal comma; GPSPartValue reads either separator in any culture.
         arr1(1) = Replace(arr1(1), ".", ",")
         new_deg_string = new_deg_string + arr1(1) + "°"
-        convertExifGPSDegToDec = Double.Parse(arr1(1))
+        convertExifGPSDegToDec = GPSPartValue(arr1(1))
 
 
         M = arr(1)
         arr1 = M.Split("="c)
         arr1(1) = Replace(arr1(1), ".", ",")
         new_deg_string = new_deg_string + " " + arr1(1) + "′"
-        convertExifGPSDegToDec = convertExifGPSDegToDec + Double.Parse(arr1(1)) / 60
+        convertExifGPSDegToDec = convertExifGPSDegToDec + GPSPartValue(arr1(1)) / 60
 
+        ' Degrees and minutes alone leave no third part, or an empty one after a trailing space.
+        If arr.Length < 3 OrElse arr(2) = "" Then Exit Function
         S1 = arr(2)
         arr1 = S1.Split("="c)
         arr1(1) = Replace(arr1(1), ".", ",")
         new_deg_string = new_deg_string + " " + arr1(1) + "′′"
-        convertExifGPSDegToDec = convertExifGPSDegToDec + Double.Parse(arr1(1)) / 3600
+        convertExifGPSDegToDec = convertExifGPSDegToDec + GPSPartValue(arr1(1)) / 3600
 
 
+    End Function
+
+    ''' <summary>
+    ''' One GPS part after "=": a number with "," or "." as decimal separator, or a fraction such
+    ''' as "3552/5".
+    ''' </summary>
+    Private Function GPSPartValue(ByVal part As String) As Double
+        Dim nd() As String = Replace(part, ",", ".").Split("/"c)
+        GPSPartValue = Double.Parse(nd(0), System.Globalization.CultureInfo.InvariantCulture)
+        If nd.Length > 1 Then GPSPartValue = GPSPartValue / Double.Parse(nd(1), System.Globalization.CultureInfo.InvariantCulture)
     End Function
     Public Function NormalizeExposureValue(ByRef exposurevalue As Double) As String
         'Normalize ExposureValue

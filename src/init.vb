@@ -556,10 +556,11 @@ Module init
 			DigiAlbumSchemes(i).Initialize()
 		Next
 
-		' Only subfolders named scheme_* are read, each into the next slot in listing order.
+		' Only subfolders named scheme_* are read, each into the next slot in listing order, up to
+		' MaxAlbumSchemes.
 		ReadDirNodes(DigiAlbumConfigDir, "scheme_*", files, IO.FileAttributes.Directory)
 		For i = 0 To files.curFileNodeCount - 1
-			If IsFileDir(DigiAlbumConfigDir & files.FileNodes(i)) Then
+			If IsFileDir(DigiAlbumConfigDir & files.FileNodes(i)) And actAlbumSchemeCount < MaxAlbumSchemes Then
 				actAlbumSchemeCount += 1
 				ret = ReadAlbumScheme(DigiAlbumSchemes(actAlbumSchemeCount), DigiAlbumConfigDir & files.FileNodes(i))
 				' ReadAlbumScheme returns True on failure, which ends the program.
@@ -1427,6 +1428,7 @@ errhdlr2:
 			maxstoplistindex += 1
 			If maxstoplistindex > maxstoplistlines Then
 				Log.Write("Warnung: Grenze für maximale Anzahl von Zeilen für die Stopliste erreicht!")
+				maxstoplistindex = maxstoplistlines
 				Exit While
 			End If
 			' Input reads one comma- or line-delimited field, so a line with commas gives several

@@ -10,14 +10,16 @@ Module Misc
                                   ByRef MatchString As String, _
                                   ByRef ReplString As String) As String
         Dim Ktemp As String
-        Dim i As Short
+        Dim i As Integer
 
         Ktemp = line
         i = 1
         Do
             i = InStr(i, Ktemp, MatchString)
-            If (i < 1) Then Exit Do
+            If (i < 1) Or (MatchString = "") Then Exit Do
             Ktemp = Mid(Ktemp, 1, i - 1) + ReplString + Mid(Ktemp, i + Len(MatchString))
+            ' The search goes on after the inserted text, which may hold the match text itself.
+            i = i + Len(ReplString)
         Loop
 
         Return Ktemp
@@ -59,7 +61,7 @@ Module Misc
         Dim count As Integer
         Dim row As String
         Dim myTxt As String
-        lines = Split(Environment.StackTrace, Chr(9))
+        lines = Split(Environment.StackTrace, Environment.NewLine)
         count = -1
         For Each row In lines
             ' Matching frames are packed to the front of the same array. With no match, count
@@ -92,7 +94,8 @@ Module Misc
         If Left(result, 1) = " " Then
             result = Mid(result, 2)
         End If
-        ' Pads with leading zeros up to width, so StrInt(7, 3) gives "007".
+        ' Pads with leading zeros up to width, so StrInt(7, 3) gives "007" and StrInt(-7, 3) "-07".
+        If num < 0 And width <> 0 Then Return "-" + StrInt(-num, width - 1)
         If width <> 0 Then
             Do While Len(result) < width
                 result = "0" + result

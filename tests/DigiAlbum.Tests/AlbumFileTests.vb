@@ -2,6 +2,16 @@ Imports DigiAlbum
 
 Public Class AlbumFileTests
     <Fact>
+    Public Sub IniFileReadsMoreKeysThanItsCapacity()
+        Dim file As String = Path.Combine(TestPictures.NewTempDir(), "viele.ini")
+        IO.File.WriteAllText(file, String.Concat(Enumerable.Range(1, 5).Select(Function(i) "[k" & i & "]" & vbLf & "v" & i & vbLf)))
+        Dim ini As New T_IniFile(3)
+        ini.setFilePath(file)
+        Assert.Equal(0, ini.Read())
+        Assert.Equal("v5", ini.GetKey("k5", ""))
+    End Sub
+
+    <Fact>
     Public Sub RecentListKeepsOrderAndLimitAcrossARestart()
         Dim app As String = "DigiAlbumTest" & Guid.NewGuid().ToString("N")
         Try

@@ -25,6 +25,13 @@ Public Class DescriptionTests
     End Sub
 
     <Fact>
+    Public Sub ViewerCommandTakesAPathHoldingItsPlaceholder()
+        Dim command As Threading.Tasks.Task(Of String) = Threading.Tasks.Task.Run(Function() Misc.ReplaceString("viewer $1", "$1", "/fotos/$1/a.jpg"))
+        Assert.True(command.Wait(5000))
+        Assert.Equal("viewer /fotos/$1/a.jpg", command.Result)
+    End Sub
+
+    <Fact>
     Public Sub RotationTurnsTheJpegAndReportsErrorsWithTrue()
         ProgramRun.InitInProcess()
         Dim dir As String = TestPictures.NewTempDir()

@@ -1,5 +1,15 @@
 Public Class GenerateAlbumTests
     <Fact>
+    Public Sub StopListOfMoreThanAHundredEntriesIsChecked()
+        ProgramRun.InitInProcess()
+        init.DigiAlbumEtcDir = TestPictures.NewTempDir() & "/"
+        File.WriteAllLines(init.DigiAlbumEtcDir & "stoplist.txt", Enumerable.Range(1, 101).Select(Function(i) "verbergen" & i))
+        init.ReadStopList()
+        Assert.True(init.CheckIfInStopList("/fotos/verbergen7"))
+        Assert.False(init.CheckIfInStopList("/fotos/urlaub"))
+    End Sub
+
+    <Fact>
     Public Sub GenWritesPagesThumbnailsAndScaledPictures()
         Dim dir As String = TestPictures.NewTempDir()
         Dim src As String = Path.Combine(dir, "bilder")
