@@ -103,14 +103,14 @@ Module fotobuch_main
                             ImgLib_SetPixel(dst_img, x, y + logo_space, red, green, blue)
                         Next
                     Next
-                End If
-                ' Clears the band the content was moved out of, so no copy of the top rows stays
-                ' behind.
-                For x = 0 To dst_width
-                    For y = 0 To logo_space
-                        ImgLib_SetPixel(dst_img, x, y, background_color.r, background_color.g, background_color.b)
+                    ' Clears the band the content was moved out of, so no copy of the top rows
+                    ' stays behind.
+                    For x = 0 To dst_width
+                        For y = 0 To logo_space - 1
+                            ImgLib_SetPixel(dst_img, x, y, background_color.r, background_color.g, background_color.b)
+                        Next
                     Next
-                Next
+                End If
             End If
 
             ' save current bitmap as jpeg file
@@ -240,6 +240,7 @@ Module fotobuch_main
             ImgLib_DeleteBitmap(src_img)
             If retcode <> 1 Then
                 Console.WriteLine("Error " & StrInt(retcode) & " while scaling " & imagefilename)
+                If dst_img_tmp2 <> 0 Then ImgLib_DeleteBitmap(dst_img_tmp2)
                 Exit Function
             End If
             ' Re-reads the real size, because aspect fitting and rounding can differ from the
@@ -325,12 +326,12 @@ Module fotobuch_main
                                 ImgLib_SetPixel(dst_img, x + logo_space, y, red, green, blue)
                             Next
                         Next
-                    End If
-                    For x = 0 To logo_space
-                        For y = cur_dst_y To cur_dst_y + cur_dst_lineheight
-                            ImgLib_SetPixel(dst_img, x, y, background_color.r, background_color.g, background_color.b)
+                        For x = 0 To logo_space - 1
+                            For y = cur_dst_y To cur_dst_y + cur_dst_lineheight
+                                ImgLib_SetPixel(dst_img, x, y, background_color.r, background_color.g, background_color.b)
+                            Next
                         Next
-                    Next
+                    End If
                 End If
                 cur_dst_x = 0
                 cur_dst_y = cur_dst_y + cur_dst_lineheight
@@ -569,6 +570,7 @@ Module fotobuch_main
                     rectF = New System.Drawing.RectangleF(x_cur_line, y_cur_line, string_size.Width, string_size.Height)
 
                     x_next_line = string_size.Width
+                    If x_next_line > maxwidth_cur_line Then maxwidth_cur_line = x_next_line
                     ' maintain y_cur_line
                     y_next_line = y_cur_line
                 End If
@@ -600,6 +602,8 @@ Module fotobuch_main
                         End If
                     Next
                 Next
+                gr.Dispose()
+                bitmap.Dispose()
             End If
             draw_text = used_rect
         End Function

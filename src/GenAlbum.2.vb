@@ -21,7 +21,7 @@ Partial Module GenAlbum
             vnr = vnr + 1
         Loop While vnr <= 51
         ' Variable 87 holds the link to the common files directory itself.
-        SetStdVarVal(varset, 87, EvalRelLink(genpathinfo.commonfilesdir, ""))
+        SetStdVarVal(varset, 87, EvalRelLink(genpathinfo.pathname.dst, genpathinfo.commonfilesdir))
     End Sub
 
     Sub SetAlbumSchemeVars(ByRef varset As T_VarVals, ByRef scheme As T_AlbumScheme)
@@ -374,7 +374,7 @@ ende:
         Else
             Dim chapterimageinfo As T_ChapterImageInfo
             chapterimageinfo.Initialize()
-            If EvalChapterImageInfo(genpathinfo, AlbumFileNodes, chapterimageinfo) <> 0 Then GenHTMLChapter = 1
+            If EvalChapterImageInfo(genpathinfo, AlbumFileNodes, chapterimageinfo) <> 0 Then Return 1
 
             GenHTMLChapter = 0
 
@@ -414,7 +414,7 @@ ende:
                     SetIndexMainPageVars(varset, DigiAlbumSchemes(theGenAlbumParam.config.mainschemeindex), "")
                     For i = 1 To theGenAlbumParam.config.actScaledSchemeCount
                         SetAlbumSchemeVars(varset, DigiAlbumSchemes(theGenAlbumParam.config.scaledSchemes(i).schemeindex))
-                        GenIndexPages(rc, genpathinfo, theGenAlbumParam.config.scaledSchemes(i), DigiAlbumSchemes(theGenAlbumParam.config.scaledSchemes(i).schemeindex), chapterimageinfo, chapterlinkinfo, varset, False)
+                        If GenIndexPages(rc, genpathinfo, theGenAlbumParam.config.scaledSchemes(i), DigiAlbumSchemes(theGenAlbumParam.config.scaledSchemes(i).schemeindex), chapterimageinfo, chapterlinkinfo, varset, False) = 1 Then GenHTMLChapter = 1
                     Next i
                 End If
             End If

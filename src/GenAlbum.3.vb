@@ -186,7 +186,7 @@ Partial Module GenAlbum
         SetPicPageVars(varset, albumscheme, _
                        scaledimagedirname, _
                        relpicdirname, _
-                       chapterinfo.imageinfos(1))
+                       chapterinfo.imageinfos(0))
 
     End Sub
     Public Sub SetIndexMainPageVars(ByRef varset As T_VarVals, ByRef albumscheme As T_AlbumScheme, ByRef reldir As String)
@@ -364,8 +364,8 @@ Partial Module GenAlbum
 
                         hfo = FileLib.OpenTextOutputFile(htmlpagepathname)
                         ' A negative handle means the file could not be opened. The function then
-                        ' returns 0 and no further pages are written.
-                        If hfo < 0 Then Exit Function
+                        ' returns 1 and no further pages are written.
+                        If hfo < 0 Then GenIndexPages = 1 : Exit Function
 
                         '15.09.18
                         Print(hfo, EvalCode(varset, albumscheme.pageschemes(pageschemeindex).codes, 1))

@@ -52,13 +52,16 @@ Partial Module GenAlbum
                     If j >= chapterinfo.subchapter(subchapterindex + 1).fileindex Then
                         ' An open row must be padded and closed before the next subchapter header
                         ' is written.
+                        ' A row that was just filled is already closed (k = 0).
                         If newrow Then
-                            If scaledpagescheme.ThumbnailsPerRow <> 0 Then
-                                For index = k + 1 To scaledpagescheme.ThumbnailsPerRow
-                                    Print(fh, EvalCode(varset, pagescheme.codes, 18))
-                                Next index
+                            If k <> 0 Then
+                                If scaledpagescheme.ThumbnailsPerRow <> 0 Then
+                                    For index = k + 1 To scaledpagescheme.ThumbnailsPerRow
+                                        Print(fh, EvalCode(varset, pagescheme.codes, 18))
+                                    Next index
+                                End If
+                                Print(fh, EvalCode(varset, pagescheme.codes, 19))
                             End If
-                            Print(fh, EvalCode(varset, pagescheme.codes, 19))
                             Print(fh, EvalCode(varset, pagescheme.codes, 20))
                             newrow = False
                         End If
@@ -130,6 +133,7 @@ Partial Module GenAlbum
         ' Subchapter values are cleared so later sections do not inherit them.
         ResetPageVar(varset, 37)
         ResetPageVar(varset, 38)
+        ResetPageVar(varset, 39)
 
     End Function
 

@@ -156,6 +156,7 @@ Partial Module GenAlbum
             If imageinfo.rotation <> 0 Then
                 GlobProgressCounter = GlobProgressCounter + 1
                 If theDAProgressDialog.UpdateAndCheckForAbort(GlobProgressCounter, bgorigfile) Then
+                    Call ImgLib_DeleteBitmap(imghandle)
                     GenResizedImages = -5
                     Exit Function
                 End If
@@ -192,7 +193,7 @@ Partial Module GenAlbum
                 pathname = genpathinfo.pathname.dst + bgresdir + "\" + filename
                 ' only copy the origimgage if no scaling is needed
                 If IsScalingOfOrigImageNeeded(imageinfo, thumbsize) = False Then
-                    If FileExists(pathname) = False Then
+                    If FileExists(pathname) = False Or FileLastWriteDateCompareFirstParmIsNewer(bgorigfile, pathname) Then
                         CopyFile(bgorigfile, pathname)
                         countResizedImages += 1
                     End If
@@ -204,7 +205,7 @@ Partial Module GenAlbum
                         GlobProgressCounter = GlobProgressCounter + 1
                         If theDAProgressDialog.UpdateAndCheckForAbort(GlobProgressCounter, bgorigfile) Then
                             GenResizedImages = -5
-                            Exit Function
+                            Exit For
                         End If
                         ' Thumbnails use the scheme's own quality even in pdf mode. Only the
                         ' larger image below uses qual.

@@ -69,6 +69,8 @@ Module enlarge
         y2 = y2 + 1
         System.Console.WriteLine("saving " + fname)
         ImgLib.ImgLib_SaveImageWithStandardOptions(newb, 7, fname)
+        ImgLib.ImgLib_DeleteBitmap(b)
+        ImgLib.ImgLib_DeleteBitmap(newb)
 
     End Sub
 

@@ -520,8 +520,10 @@ Partial Module GenAlbum
                     ' Each entry holds the directory and the file name separated by a tab.
                     GenHTMLFileList.Add(dstdir & vbTab & dstfile)
                     hndl = OpenTextOutputFile(actpage)
+                    ' The index variables below are set again and 1 reports the failure.
                     If hndl < 0 Then
-                        Exit Function
+                        ret = 1
+                        Exit For
                     End If
                     Print(hndl, EvalCode(varset, albumscheme.pageschemes(i).codes, 1))
                     Print(hndl, EvalCode(varset, albumscheme.pageschemes(i).codes, 2))

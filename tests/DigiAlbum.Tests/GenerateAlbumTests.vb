@@ -51,13 +51,31 @@ Public Class GenerateAlbumTests
     End Sub
 
     <Fact>
-    Public Sub SchemePageShowsEachChaptersFolderName()
+    Public Sub SecondRunRefreshesAThumbnailCopiedFromAChangedPicture()
+        Dim dir As String = TestPictures.NewTempDir()
+        Dim src As String = Path.Combine(dir, "bilder")
+        Dim dst As String = Path.Combine(dir, "web")
+        Directory.CreateDirectory(dst)
+        Dim picture As String = Path.Combine(src, "klein.jpg")
+        TestPictures.WritePicture(picture, 150, 112)
+        Dim album As String = TestPictures.WriteAlbum(dir, src, dst)
+        ProgramRun.Run("/GEN " & album)
+        TestPictures.WritePicture(picture, 140, 105)
+        File.SetLastWriteTime(picture, DateTime.Now.AddMinutes(1))
+
+        ProgramRun.Run("/GEN " & album)
+
+        Assert.Equal(New Drawing.Size(140, 105), TestPictures.PictureSize(Path.Combine(dst, "_digialbum_", "_160x120_", "klein.jpg")))
+    End Sub
+
+    <Fact>
+    Public Sub SchemePageShowsEachChaptersFolderNameFirstPictureAndCommonFiles()
         Dim dir As String = TestPictures.NewTempDir()
         Dim home As String = Path.Combine(dir, "home")
         Dim etc As String = Path.Combine(home, ".config", "DigiAlbum", "2.50", "etc")
         FileIO.FileSystem.CopyDirectory(Path.Combine(ProgramRun.ProgramDir, "etc"), etc)
         Dim index As String = Path.Combine(etc, "de", "scheme_Standard", "index.ini")
-        File.WriteAllText(index, File.ReadAllText(index).Replace("<h1>$(CHAPTER_TITLE)</h1>", "<h1>$(CHAPTER_TITLE)</h1>DIRKEY=[$(CHAPTER_DIRKEY)]"))
+        File.WriteAllText(index, File.ReadAllText(index).Replace("<h1>$(CHAPTER_TITLE)</h1>", "<h1>$(CHAPTER_TITLE)</h1>DIRKEY=[$(CHAPTER_DIRKEY)] FIRST=[$(PAGES[picture])] COMMON=[$(CUR_ROOT_LINK)]"))
         Dim src As String = Path.Combine(dir, "bilder")
         Dim dst As String = Path.Combine(dir, "web")
         Directory.CreateDirectory(dst)
@@ -70,7 +88,7 @@ Public Class GenerateAlbumTests
 
         Dim root As String = Path.Combine(dst, "_digialbum_")
         Assert.Contains("DIRKEY=[bilder]", File.ReadAllText(Path.Combine(root, "index.htm")))
-        Assert.Contains("DIRKEY=[Urlaub]", File.ReadAllText(Path.Combine(root, "Urlaub", "index.htm")))
+        Assert.Contains("DIRKEY=[Urlaub] FIRST=[_800x600_/u.jpg_picture.htm] COMMON=[../_common_]", File.ReadAllText(Path.Combine(root, "Urlaub", "index.htm")))
         Assert.Contains("DIRKEY=[zweiter]", File.ReadAllText(Path.Combine(root, "$_00_zweiter", "index.htm")))
     End Sub
 End Class
