@@ -15,7 +15,7 @@ Module DA_AlbumConfig
         Dim mainschemeindex As Integer
 
         Const maxscaledschemes As Integer = 10
-        <VBFixedArray(10)> Dim scaledSchemes() As T_ScaledAlbumScheme
+        <VBFixedArray(maxscaledschemes)> Dim scaledSchemes() As T_ScaledAlbumScheme
         ' number of scaledSchemes actually read from file.
         ' Plus 1, because the scaledSchemes indexes are used internally
         ' [1..actMaxScaledAlbumSchemeIndex].
@@ -57,7 +57,7 @@ Module DA_AlbumConfig
     Public Class T_AlbumConfigs
         'all album config files in fixed array
         Public Const MaxAlbumConfigs As Integer = 20
-        <VBFixedArray(20)> Dim digiAlbumConfigs(MaxAlbumConfigs) As T_AlbumConfig
+        <VBFixedArray(MaxAlbumConfigs)> Dim digiAlbumConfigs(MaxAlbumConfigs) As T_AlbumConfig
         Dim curAlbumConfigIndex As Integer
         Dim actAlbumConfigCount As Integer
         Public Const UserDefConfigFileKey As String = "userdef"
@@ -115,7 +115,7 @@ Module DA_AlbumConfig
             ' All slots are initialised again, so entries left from an earlier Read or delete do
             ' not show through.
             actAlbumConfigCount = 0
-            actPhotoConfigFileNodes.Initialize(860)
+            actPhotoConfigFileNodes.Initialize(MaxFilesInDir)
             For i = 1 To (MaxAlbumConfigs)
                 digiAlbumConfigs(i).Initialize()
             Next i

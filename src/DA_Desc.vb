@@ -43,7 +43,7 @@ Friend Class DA_Desc
 		Dim maxlevcount As Integer
 		
 		' The list holds up to 860 entries.
-		imgchildlist.Initialize(860)
+		imgchildlist.Initialize(MaxFilesInDir)
 		tmppath = curDigiAlbum.AddDescImagePath & "..\" ' Ermittle Verzeichnisliste in vorheriger Ebene
 		If FileLib.ReadDir(tmppath, "", FileAttribute.Directory, imgchildlist) < 0 Then
 			Exit Sub
@@ -458,8 +458,8 @@ L0:
 		Dim imgchildlist As FileLib.T_FileNodeList
 		Dim i As Integer
 		
-		imgchildlist.Initialize(860)
-		CurImageList.Initialize(860)
+		imgchildlist.Initialize(MaxFilesInDir)
+		CurImageList.Initialize(MaxFilesInDir)
 		FileLib.ReadDir(curDigiAlbum.AddDescImagePath, "", FileAttribute.Normal, imgchildlist)
 		
 		For i = 0 To imgchildlist.curFileNodeCount - 1

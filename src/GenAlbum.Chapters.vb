@@ -21,32 +21,32 @@ Partial Module GenAlbum
             vnr = vnr + 1
         Loop While vnr <= 51
         ' Variable 87 holds the link to the common files directory itself.
-        SetStdVarVal(varset, 87, EvalRelLink(genpathinfo.pathname.dst, genpathinfo.commonfilesdir))
+        SetStdVarVal(varset, CUR_ROOT_LINK, EvalRelLink(genpathinfo.pathname.dst, genpathinfo.commonfilesdir))
     End Sub
 
     Sub SetAlbumSchemeVars(ByRef varset As T_VarVals, ByRef scheme As T_AlbumScheme)
-        SetStdVarVal(varset, 10, scheme.name)
-        SetStdVarVal(varset, 11, scheme.desc)
+        SetStdVarVal(varset, SCHEME_NAME, scheme.name)
+        SetStdVarVal(varset, SCHEME_DESC, scheme.desc)
     End Sub
 
     Sub SetPageSchemeVars(ByRef varset As T_VarVals, ByRef pagescheme As T_PageScheme, ByRef genpathinfo As T_GenPathInfo)
-        SetStdVarVal(varset, 12, pagescheme.name)
+        SetStdVarVal(varset, PAGESCHEME_NAME, pagescheme.name)
         SetCommonFileVars(varset, pagescheme, genpathinfo)
     End Sub
 
 
     Sub SetScaledChapterArrayVars(ByRef varset As T_VarVals, ByRef srcpathname As String, ByRef dstpathname As String, ByRef chapterinfo As T_ChapterImageInfo, ByRef scaledpagescheme As T_ScaledAlbumScheme)
         Dim i As Integer
-        ResetStdVar(varset, 32)
-        ResetStdVar(varset, 33)
-        ResetStdVar(varset, 34)
-        ResetStdVar(varset, 35)
+        ResetStdVar(varset, CHAPTER_FULLPICTUREFILENAME_ARRAY)
+        ResetStdVar(varset, CHAPTER_PICTUREWIDTH_ARRAY)
+        ResetStdVar(varset, CHAPTER_PICTUREHEIGHT_ARRAY)
+        ResetStdVar(varset, CHAPTER_THUMBNAILFILENAME_ARRAY)
 
         Dim tdir As String, scaledimage_dir As String
         tdir = EvalImageDirName(scaledpagescheme.thumbnailsize.width, scaledpagescheme.thumbnailsize.height)
         scaledimage_dir = EvalImageDirName(scaledpagescheme.ScaledImageSize.width, scaledpagescheme.ScaledImageSize.height)
         Dim srcpict_list As String = ""
-        Dim carousel As String = ""
+        Dim thumbnaillist As String = ""
         Dim imgwidthlist As String = ""
         Dim imgheightlist As String = ""
         For i = 0 To chapterinfo.image_count - 1
@@ -85,8 +85,8 @@ Partial Module GenAlbum
 
             fname = EvalScaledImageName(chapterinfo.imageinfos(i), scaledpagescheme.thumbnailsize)
             tname = Replace(ConcatPathname(tdir, fname), "\", "/")
-            If carousel <> "" Then carousel = carousel & ", "
-            carousel = carousel & """" & tname & """"
+            If thumbnaillist <> "" Then thumbnaillist = thumbnaillist & ", "
+            thumbnaillist = thumbnaillist & """" & tname & """"
         Next
         ' A single image still yields two-element size lists, e.g. "640" becomes "640, 0" and
         ' "480" becomes "480, 0".
@@ -97,11 +97,11 @@ Partial Module GenAlbum
         End If
 
 
-        SetStdVarVal(varset, 32, srcpict_list)
-        SetStdVarVal(varset, 35, carousel)
+        SetStdVarVal(varset, CHAPTER_FULLPICTUREFILENAME_ARRAY, srcpict_list)
+        SetStdVarVal(varset, CHAPTER_THUMBNAILFILENAME_ARRAY, thumbnaillist)
 
-        SetStdVarVal(varset, 33, imgwidthlist)
-        SetStdVarVal(varset, 34, imgheightlist)
+        SetStdVarVal(varset, CHAPTER_PICTUREWIDTH_ARRAY, imgwidthlist)
+        SetStdVarVal(varset, CHAPTER_PICTUREHEIGHT_ARRAY, imgheightlist)
     End Sub
 
     Function ScanRecursiveDirForAlbumFileNodes(ByVal rc As Integer, ByRef genpathinfo As T_GenPathInfo, ByVal genHTMLPages As Boolean, ByRef DirsWithOwnChapter As T_SrcDstDirList) As Integer
@@ -113,9 +113,9 @@ Partial Module GenAlbum
         End If
 
         Dim dirnames As T_FileNodeList
-        dirnames.Initialize(860)
+        dirnames.Initialize(MaxFilesInDir)
 
-        Dim subnodecountlist(860) As Integer
+        Dim subnodecountlist(MaxFilesInDir) As Integer
         ' An unreadable directory ends this level with result 0, not as an abort.
         If ReadDir(genpathinfo.pathname.src, "", 16, dirnames) < 0 Then GoTo ende
         Dim i As Integer
@@ -206,7 +206,7 @@ Partial Module GenAlbum
 
 
         Dim extalbumnodes As T_FileNodeList
-        extalbumnodes.Initialize(20)
+        extalbumnodes.Initialize(MaxXLinks)
         ' XLinks holds one external folder per line, relative to the source directory or absolute;
         ' a trailing backslash is stripped before joining.
         Dim t As String = T_IniFile.ReadAndGetKey(genpathinfo.pathname.src & curDAIni.DirDscName, "XLinks", "")
@@ -321,7 +321,7 @@ ende:
                         ' Subchapter slots are 1-based and capped at 20. On the 21st distinct key
                         ' the whole loop ends, so the remaining files of the chapter are not added
                         ' as images either.
-                        If cur_subchapter_posi < 20 Then
+                        If cur_subchapter_posi < MaxSubChaptersInDir Then
                             cur_subchapter_posi = cur_subchapter_posi + 1
                             chapterimageinfo.subchapter_count = chapterimageinfo.subchapter_count + 1
                             chapterimageinfo.subchapter(cur_subchapter_posi).key = et
@@ -333,7 +333,7 @@ ende:
                             chapterimageinfo.subchapter(cur_subchapter_posi).title = ptitle
                             chapterimageinfo.subchapter(cur_subchapter_posi).desc = pdesc
                         Else
-                            Log.Write("Error: " & genpathinfo.pathname.src & et & ": zu viele (>" & StrInt(20) & " ) Unterkapitel!")
+                            Log.Write("Error: " & genpathinfo.pathname.src & et & ": zu viele (>" & StrInt(MaxSubChaptersInDir) & " ) Unterkapitel!")
                             Exit For
                         End If
                     End If
@@ -391,7 +391,7 @@ ende:
 
             Dim subchapterscreatedcount As Integer
             SetIndexMainPageVars(varset, DigiAlbumSchemes(theGenAlbumParam.config.mainschemeindex), "")
-            SetStdVarVal(varset, 21, ConvHref(Mid(RemoveTailPathSeparator(genpathinfo.pathname.src), InStrRev(RemoveTailPathSeparator(genpathinfo.pathname.src), "\") + 1)))
+            SetStdVarVal(varset, CHAPTER_DIRKEY, ConvHref(Mid(RemoveTailPathSeparator(genpathinfo.pathname.src), InStrRev(RemoveTailPathSeparator(genpathinfo.pathname.src), "\") + 1)))
             Dim suppresskonstindexpage = False
             ' In pdf mode the index pages are not written up front. They are written after the
             ' picture pages below, so they can reflect the subchapters created there.

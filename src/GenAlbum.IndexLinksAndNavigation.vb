@@ -37,8 +37,8 @@ Partial Module GenAlbum
 
             ' Variables 19 and 27 are overwritten for every chapter below, so the page-level
             ' values are saved here and restored after the loop.
-            mainvaldigialbumtitle = GetStdVarVal(varset, 19)
-            mainvaldigialbumurl = GetStdVarVal(varset, 27)
+            mainvaldigialbumtitle = GetStdVarVal(varset, CHAPTER_TITLE)
+            mainvaldigialbumurl = GetStdVarVal(varset, CHAPTER_MAINTHUMBNAIL_LINK)
 
             If logx IsNot Nothing Then logx.WriteLine("...GenIndexHyperlinkSection fuer ""{0}""", genpathinfo.pathname.src)
 
@@ -53,15 +53,15 @@ Partial Module GenAlbum
                 GetDirPrintInfo(chapterlinkinfo.linkdirs.src.FileNodes(i), chapterlinkinfo.linkdirs.dst.FileNodes(i), title, description, thumbnailimagename)
                 GetRelLinkInfo(chapterlinkinfo.linkdirs.src.FileNodes(i), chapterlinkinfo.linkdirs.dst.FileNodes(i), genpathinfo.pathname.dst, thumbnailrelpathname, thumbnaildstdirname)
                 'reuse variablesets
-                SetStdVarVal(varset, 19, thumbnaildstdirname)
+                SetStdVarVal(varset, CHAPTER_TITLE, thumbnaildstdirname)
                 SetIndexPageVars(varset, albumscheme, scaledpagescheme, thumbnailrelpathname, 1)
-                SetStdVarVal(varset, 54, Misc.StrInt(scaledpagescheme.thumbnailsize.width, 0))
-                SetStdVarVal(varset, 55, Misc.StrInt(scaledpagescheme.thumbnailsize.height, 0))
+                SetStdVarVal(varset, PIC_THUMBNAILWIDTH, Misc.StrInt(scaledpagescheme.thumbnailsize.width, 0))
+                SetStdVarVal(varset, PIC_THUMBNAILHEIGHT, Misc.StrInt(scaledpagescheme.thumbnailsize.height, 0))
 
                 ' Without an Image key, 45 and 27 are reset so the previous chapter's thumbnail
                 ' does not carry over into this cell.
                 If thumbnailimagename <> "" Then
-                    SetStdVarVal(varset, 45, thumbnailimagename)
+                    SetStdVarVal(varset, PIC_FILENAME, thumbnailimagename)
                     SplitPathWithSubChapterDir(CStr(chapterlinkinfo.linkdirs.src.FileNodes(i) & "\" & thumbnailimagename), thumbnailsrcpathname, thumbnailsrcdirname)
                     SplitPathWithSubChapterDir(CStr(chapterlinkinfo.linkdirs.dst.FileNodes(i) & "\" & thumbnailimagename), thumbnaildstpathname, thumbnailsrcdirname)
                     imageinfo = GetImageInfo(thumbnailsrcpathname, thumbnailsrcdirname)
@@ -69,13 +69,13 @@ Partial Module GenAlbum
                     thumbnail_oldpathname = EvalRelLink(genpathinfo.pathname.dst, thumbnaildstpathname)
                     thumbnail_oldpathname = ConcatPathname(thumbnail_oldpathname, thumbnaildirname)
                     thumbnail_oldpathname = thumbnail_oldpathname & "\" & EvalScaledImageName(imageinfo, scaledpagescheme.thumbnailsize)
-                    SetStdVarVal(varset, 27, thumbnail_oldpathname)
+                    SetStdVarVal(varset, CHAPTER_MAINTHUMBNAIL_LINK, thumbnail_oldpathname)
                     If imageinfo.qual >= theGenAlbumParam.minqual Or imageinfo.orig >= theGenAlbumParam.minorig Then
                         Log.Write("Warnung: '" & thumbnail_oldpathname & "' existiert möglicherweise nicht (Wertung zu gering!)")
                     End If
                 Else
-                    ResetStdVar(varset, 45)
-                    ResetStdVar(varset, 27)
+                    ResetStdVar(varset, PIC_FILENAME)
+                    ResetStdVar(varset, CHAPTER_MAINTHUMBNAIL_LINK)
                 End If
                 VB.FileSystem.Print(fh, EvalCode(varset, pagescheme.codes, 12))
                 col_count = col_count + 1
@@ -96,8 +96,8 @@ Partial Module GenAlbum
             End If
 
             'reuse variablesets (restore)
-            SetStdVarVal(varset, 19, mainvaldigialbumtitle)
-            SetStdVarVal(varset, 27, mainvaldigialbumurl)
+            SetStdVarVal(varset, CHAPTER_TITLE, mainvaldigialbumtitle)
+            SetStdVarVal(varset, CHAPTER_MAINTHUMBNAIL_LINK, mainvaldigialbumurl)
             ' Passing an empty link path resets the index variables from chapter level back to
             ' page level.
             SetIndexPageVars(varset, albumscheme, scaledpagescheme, "", 1)
@@ -134,7 +134,7 @@ Partial Module GenAlbum
         SetAlbumSchemeVars(varset, albumscheme)
         ' Variable 23 stays empty in the single-scheme case and is set to "TRUE" only when a
         ' selection page is built.
-        ResetStdVar(varset, 23)
+        ResetStdVar(varset, CHAPTER_INDEXMAIN)
         maincontent_schemeno = SearchFirstSchemeTypeIndex(albumscheme, 1)
         second_navigation_schemeno = SearchFirstSchemeTypeIndex(albumscheme, 2)
         ' Without a type-1 page scheme nothing is written, but the album scheme variables are
@@ -143,7 +143,7 @@ Partial Module GenAlbum
         If theGenAlbumParam.config.actScaledSchemeCount = 1 Then
             SetIndexPageVars(varset, albumscheme, theGenAlbumParam.config.scaledSchemes(1), "", 1)
         Else
-            SetStdVarVal(varset, 23, "TRUE")
+            SetStdVarVal(varset, CHAPTER_INDEXMAIN, "TRUE")
             thumbnail_oldpathname = GetPageVarVal(varset, albumscheme.pageschemes(maincontent_schemeno).varindex)
             For i = 1 To albumscheme.actpageschemecount
                 If albumscheme.pageschemes(i).type <> 1 Then Continue For
@@ -199,8 +199,8 @@ Partial Module GenAlbum
         ' Page generation reads variables 10 and 11, so they are set to each scheme's name and
         ' description before its pass.
         For i = 1 To theGenAlbumParam.config.actScaledSchemeCount
-            SetStdVarVal(varset, 10, init.DigiAlbumSchemes(theGenAlbumParam.config.scaledSchemes(i).schemeindex).name)
-            SetStdVarVal(varset, 11, init.DigiAlbumSchemes(theGenAlbumParam.config.scaledSchemes(i).schemeindex).desc)
+            SetStdVarVal(varset, SCHEME_NAME, init.DigiAlbumSchemes(theGenAlbumParam.config.scaledSchemes(i).schemeindex).name)
+            SetStdVarVal(varset, SCHEME_DESC, init.DigiAlbumSchemes(theGenAlbumParam.config.scaledSchemes(i).schemeindex).desc)
             retval = GenAllPicturePagesInCurrentChapter(genpathinfo, chapterinfo, i, theGenAlbumParam.config.scaledSchemes(i), init.DigiAlbumSchemes(theGenAlbumParam.config.scaledSchemes(i).schemeindex), varset, onlyOneHtmlRun)
             If retval = 1 Then
                 GenResizedImagesAndPicturePages = 1
@@ -230,8 +230,8 @@ Partial Module GenAlbum
 
         If countResizedImages > 0 Or onlyOneHtmlRun Then
             For i = 1 To theGenAlbumParam.config.actScaledSchemeCount 'create Htmlfiles
-                SetStdVarVal(varset, 10, init.DigiAlbumSchemes(theGenAlbumParam.config.scaledSchemes(i).schemeindex).name)
-                SetStdVarVal(varset, 11, init.DigiAlbumSchemes(theGenAlbumParam.config.scaledSchemes(i).schemeindex).desc)
+                SetStdVarVal(varset, SCHEME_NAME, init.DigiAlbumSchemes(theGenAlbumParam.config.scaledSchemes(i).schemeindex).name)
+                SetStdVarVal(varset, SCHEME_DESC, init.DigiAlbumSchemes(theGenAlbumParam.config.scaledSchemes(i).schemeindex).desc)
                 retval = GenAllPicturePagesInCurrentChapter(genpathinfo, chapterinfo, i, theGenAlbumParam.config.scaledSchemes(i), init.DigiAlbumSchemes(theGenAlbumParam.config.scaledSchemes(i).schemeindex), varset, False)
                 If retval = 1 Then
                     GenResizedImagesAndPicturePages = 1
@@ -298,33 +298,33 @@ Partial Module GenAlbum
         If pagenumber >= maxpages Then GetRelLinkInfo(nextdir.src, nextdir.dst, genpathinfo.pathname.dst, nextdstrelpathname, nextDscTitle)
 
         If prevdir.dst = "" And curprevindexfilename = "" Then
-            ResetStdVar(varset, 84)
-            ResetStdVar(varset, 83)
+            ResetStdVar(varset, CUR_PREVPAGE_LINK)
+            ResetStdVar(varset, CUR_PREVTITLE)
         ElseIf pagenumber > 1 Then
-            SetStdVarVal(varset, 84, curprevindexfilename)
-            SetStdVarVal(varset, 83, "(" & StrInt(pagenumber - 1, 0) & "/" & StrInt(maxpages, 0) & ")")
+            SetStdVarVal(varset, CUR_PREVPAGE_LINK, curprevindexfilename)
+            SetStdVarVal(varset, CUR_PREVTITLE, "(" & StrInt(pagenumber - 1, 0) & "/" & StrInt(maxpages, 0) & ")")
         Else
-            SetStdVarVal(varset, 84, ConcatPathname(prevdstrelpathname, defaultindexfilename))
-            SetStdVarVal(varset, 83, prevDscTitle)
+            SetStdVarVal(varset, CUR_PREVPAGE_LINK, ConcatPathname(prevdstrelpathname, defaultindexfilename))
+            SetStdVarVal(varset, CUR_PREVTITLE, prevDscTitle)
         End If
 
         If genpathinfo.backpathname.dst = "" Then
-            ResetStdVar(varset, 82)
-            ResetStdVar(varset, 81)
+            ResetStdVar(varset, CUR_BACKINDEXPAGE_LINK)
+            ResetStdVar(varset, CUR_BACKINDEXTITLE)
         Else
-            SetStdVarVal(varset, 82, ConcatPathname(backdstrelpathname, defaultindexfilename))
-            SetStdVarVal(varset, 81, relchapternavidir)
+            SetStdVarVal(varset, CUR_BACKINDEXPAGE_LINK, ConcatPathname(backdstrelpathname, defaultindexfilename))
+            SetStdVarVal(varset, CUR_BACKINDEXTITLE, relchapternavidir)
         End If
 
         If nextdir.dst = "" And curnextindexfilename = "" Then
-            ResetStdVar(varset, 86)
-            ResetStdVar(varset, 85)
+            ResetStdVar(varset, CUR_NEXTPAGE_LINK)
+            ResetStdVar(varset, CUR_NEXTTITLE)
         ElseIf pagenumber < maxpages Then
-            SetStdVarVal(varset, 86, curnextindexfilename)
-            SetStdVarVal(varset, 85, "(" & StrInt(pagenumber + 1, 0) & "/" & StrInt(maxpages, 0) & ")")
+            SetStdVarVal(varset, CUR_NEXTPAGE_LINK, curnextindexfilename)
+            SetStdVarVal(varset, CUR_NEXTTITLE, "(" & StrInt(pagenumber + 1, 0) & "/" & StrInt(maxpages, 0) & ")")
         Else
-            SetStdVarVal(varset, 86, ConcatPathname(nextdstrelpathname, defaultindexfilename))
-            SetStdVarVal(varset, 85, nextDscTitle)
+            SetStdVarVal(varset, CUR_NEXTPAGE_LINK, ConcatPathname(nextdstrelpathname, defaultindexfilename))
+            SetStdVarVal(varset, CUR_NEXTTITLE, nextDscTitle)
         End If
     End Sub
 

@@ -22,17 +22,17 @@ Partial Module GenAlbum
         Dim fileindex As Integer
     End Structure
     Public Structure T_ChapterImageInfo
-        <VBFixedArray(860)> Dim imageinfos() As T_ImageInfo
+        <VBFixedArray(MaxFilesInDir)> Dim imageinfos() As T_ImageInfo
         Dim image_count As Integer
-        <VBFixedArray(20)> Dim subchapter() As T_SubChapterInfo
+        <VBFixedArray(MaxSubChaptersInDir)> Dim subchapter() As T_SubChapterInfo
         Dim subchapter_count As Integer
         ''' <summary>
         ''' A structure cannot size its arrays itself, so Initialize must run before use. The bounds
         ''' of 860 and 20 give 861 and 21 slots and match the VBFixedArray sizes.
         ''' </summary>
         Public Sub Initialize()
-            ReDim imageinfos(860)
-            ReDim subchapter(20)
+            ReDim imageinfos(MaxFilesInDir)
+            ReDim subchapter(MaxSubChaptersInDir)
         End Sub
     End Structure
     Public Structure T_PathSrcDst
@@ -387,7 +387,7 @@ Partial Module GenAlbum
         Dim dstfilename As String
 
         ' The list holds at most 860 entries.
-        fileinfo.Initialize(860)
+        fileinfo.Initialize(MaxFilesInDir)
         Call ReadDir(scheme.dir_ + "\_common_\", "", 0, fileinfo)
         For i = 0 To fileinfo.curFileNodeCount - 1
             srcfilename = scheme.dir_ + "\_common_\" + fileinfo.FileNodes(i)

@@ -74,9 +74,9 @@ Partial Module GenAlbum
                         End If
 
                         subchapterindex = subchapterindex + 1
-                        SetStdVarVal(varset, 37, chapterinfo.subchapter(subchapterindex).key)
-                        SetStdVarVal(varset, 38, chapterinfo.subchapter(subchapterindex).title)
-                        SetStdVarVal(varset, 39, chapterinfo.subchapter(subchapterindex).desc)
+                        SetStdVarVal(varset, SUBCHAPTER_KEY, chapterinfo.subchapter(subchapterindex).key)
+                        SetStdVarVal(varset, SUBCHAPTER_TITLE, chapterinfo.subchapter(subchapterindex).title)
+                        SetStdVarVal(varset, SUBCHAPTER_DESC, chapterinfo.subchapter(subchapterindex).desc)
 
                         Print(fh, EvalCode(varset, pagescheme.codes, 21))
                     End If

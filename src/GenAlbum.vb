@@ -274,9 +274,9 @@ Partial Module GenAlbum
             Return 1
         End If
 
-        AlbumFileNodes.Initialize(860)
+        AlbumFileNodes.Initialize(MaxFilesInDir)
 
-        ChapterLink.Initialize(860)
+        ChapterLink.Initialize(MaxFilesInDir)
 
         ChapterLink.prevdir.src = PrevDir.src
         ChapterLink.prevdir.dst = PrevDir.dst
@@ -332,7 +332,7 @@ Partial Module GenAlbum
         Dim i, j, ret As Integer
         Dim pathname As String
 
-        TmpFileNodes.Initialize(860)
+        TmpFileNodes.Initialize(MaxFilesInDir)
         ' ReadDir errors are passed back unchanged. -2 from here would be read as a cancel.
         ret = ReadDir(srcPathname, "", 16, TmpFileNodes)
         If ret < 0 Then
@@ -382,7 +382,7 @@ Partial Module GenAlbum
                             ' this chapter as "_sub\file". Other subfolders are not listed here.
                             If (Len(TmpFileNodes.FileNodes(i)) > 0 And Left(TmpFileNodes.FileNodes(i), 1) = "_") Then
                                 TmpFileNodes2 = New FileLib.T_FileNodeList
-                                TmpFileNodes2.Initialize(860)
+                                TmpFileNodes2.Initialize(MaxFilesInDir)
                                 tmppath = srcPathname & TmpFileNodes.FileNodes(i) & "\"
                                 ReadDir(tmppath, "", 0, TmpFileNodes2)
                                 For j = 0 To TmpFileNodes2.curFileNodeCount - 1
@@ -413,7 +413,7 @@ Partial Module GenAlbum
     ''' </summary>
     Public Function GetAlbumFileNodeCount(ByRef pathname As String) As Integer
         Dim AlbumFileNodes As FileLib.T_FileNodeList = New FileLib.T_FileNodeList
-        AlbumFileNodes.Initialize(860)
+        AlbumFileNodes.Initialize(MaxFilesInDir)
         If ScanDirForAlbumFileNodes(pathname, AlbumFileNodes) >= 0 Then
             Return (AlbumFileNodes.curFileNodeCount)
         End If

@@ -47,7 +47,7 @@ Module init
 		Dim previewimage As String
 		Dim dir_ As String
 		Dim actpageschemecount As Integer
-		<VBFixedArray(12)> Dim pageschemes() As T_PageScheme
+		<VBFixedArray(maxpageschemes)> Dim pageschemes() As T_PageScheme
 		Sub Initialize()
 			ReDim pageschemes(maxpageschemes)
 			Dim i As Integer
@@ -78,7 +78,7 @@ Module init
 	Public DigiAlbumSchemes(MaxAlbumSchemes) As T_AlbumScheme
 
 	Structure T_ScaledAlbumSchemeChapterdata
-		<VBFixedArray(860)> Dim subpageindex() As Integer
+		<VBFixedArray(MaxFilesInDir)> Dim subpageindex() As Integer
 		Dim maxpage As Integer
 		Sub Initialize()
 			ReDim subpageindex(MaxFilesInDir)
