@@ -1,7 +1,6 @@
 #Region "Imports"
 
 Imports System.IO
-Imports DigiAlbum.ImageMagick
 Imports DigiAlbum.Misc
 Imports DigiAlbum.init
 

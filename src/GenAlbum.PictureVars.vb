@@ -1,4 +1,3 @@
-Imports DigiAlbum.Global_Renamed
 Imports VB = Microsoft.VisualBasic
 Imports System.io
 

@@ -2,7 +2,6 @@ Option Explicit On
 
 Imports System.IO
 Imports System.Diagnostics.Debug
-Imports MySharedFunctions.Misc
 
 Module exif
     'exif.dll functions
