@@ -189,7 +189,7 @@ Partial Friend Class DA_EditAlbumConfig
             EditAlbumConfig.scaledSchemes(curScaledSchemeIndex) = EditAlbumConfig.scaledSchemes(curScaledSchemeIndex + 1)
             EditAlbumConfig.scaledSchemes(curScaledSchemeIndex + 1) = tempscaledscheme
             curScaledSchemeIndex = curScaledSchemeIndex + 1
-            ListScaledAlbumSchemes.Items.RemoveAt(CInt(curScaledSchemeIndex) - 1)
+            ListScaledAlbumSchemes.Items.RemoveAt(curScaledSchemeIndex - 1)
             ListScaledAlbumSchemes.Items.Insert(curScaledSchemeIndex - 1 - 1, GetScaledSchemeListEntryString(CShort(curScaledSchemeIndex - 1)))
             ListScaledAlbumSchemes.SetSelected(curScaledSchemeIndex - 1, True)
         End If
@@ -210,7 +210,7 @@ Partial Friend Class DA_EditAlbumConfig
             EditAlbumConfig.scaledSchemes(curScaledSchemeIndex) = EditAlbumConfig.scaledSchemes(curScaledSchemeIndex - 1)
             EditAlbumConfig.scaledSchemes(curScaledSchemeIndex - 1) = tempscaledscheme
             curScaledSchemeIndex = curScaledSchemeIndex - 1
-            ListScaledAlbumSchemes.Items.RemoveAt(CInt(curScaledSchemeIndex))
+            ListScaledAlbumSchemes.Items.RemoveAt(curScaledSchemeIndex)
             ListScaledAlbumSchemes.Items.Insert(curScaledSchemeIndex - 1, GetScaledSchemeListEntryString(curScaledSchemeIndex))
             ListScaledAlbumSchemes.SetSelected(curScaledSchemeIndex - 1, True)
         End If

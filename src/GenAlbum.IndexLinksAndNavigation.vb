@@ -62,8 +62,8 @@ Partial Module GenAlbum
                 ' does not carry over into this cell.
                 If thumbnailimagename <> "" Then
                     SetStdVarVal(varset, PIC_FILENAME, thumbnailimagename)
-                    SplitPathWithSubChapterDir(CStr(chapterlinkinfo.linkdirs.src.FileNodes(i) & "\" & thumbnailimagename), thumbnailsrcpathname, thumbnailsrcdirname)
-                    SplitPathWithSubChapterDir(CStr(chapterlinkinfo.linkdirs.dst.FileNodes(i) & "\" & thumbnailimagename), thumbnaildstpathname, thumbnailsrcdirname)
+                    SplitPathWithSubChapterDir(chapterlinkinfo.linkdirs.src.FileNodes(i) & "\" & thumbnailimagename, thumbnailsrcpathname, thumbnailsrcdirname)
+                    SplitPathWithSubChapterDir(chapterlinkinfo.linkdirs.dst.FileNodes(i) & "\" & thumbnailimagename, thumbnaildstpathname, thumbnailsrcdirname)
                     imageinfo = GetImageInfo(thumbnailsrcpathname, thumbnailsrcdirname)
 
                     thumbnail_oldpathname = EvalRelLink(genpathinfo.pathname.dst, thumbnaildstpathname)

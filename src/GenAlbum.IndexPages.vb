@@ -308,26 +308,26 @@ Partial Module GenAlbum
                     SetPageSchemeVars(varset, albumscheme.pageschemes(pageschemeindex), genpathinfo)
 
                     Dim firstdstpagename As String = ""
-                    Dim s_Res As Integer = -1
-                    Dim e_Res As Integer = -1
+                    Dim startindex As Integer = -1
+                    Dim endindex As Integer = -1
                     For outpage = 1 To scaledpagescheme.chapterdata.maxpage
-                        ' Each page starts right after the last image of the previous page. s_Res
-                        ' and e_Res start again at -1 for every scheme, because the Dim with
+                        ' Each page starts right after the last image of the previous page. startindex
+                        ' and endindex start again at -1 for every scheme, because the Dim with
                         ' initializer runs again each time.
-                        s_Res = e_Res + 1
+                        startindex = endindex + 1
                         ' The scan runs one index past the last image, so subpageindex must hold
                         ' at least image_count + 1 entries. It stops at the first image on a later
-                        ' page and steps back one, leaving e_Res on the last image of this page.
-                        For e_Res = s_Res To chapterinfo.image_count
-                            If CInt(scaledpagescheme.chapterdata.subpageindex(e_Res)) > outpage Then
-                                e_Res = e_Res - 1
+                        ' page and steps back one, leaving endindex on the last image of this page.
+                        For endindex = startindex To chapterinfo.image_count
+                            If scaledpagescheme.chapterdata.subpageindex(endindex) > outpage Then
+                                endindex = endindex - 1
                                 Exit For
                             End If
                         Next
-                        ' When no later page is found, the For leaves e_Res at image_count + 1, so
+                        ' When no later page is found, the For leaves endindex at image_count + 1, so
                         ' it is clamped to the last image.
-                        If e_Res >= chapterinfo.image_count Then
-                            e_Res = chapterinfo.image_count - 1
+                        If endindex >= chapterinfo.image_count Then
+                            endindex = chapterinfo.image_count - 1
                         End If
 
                         nextpageref = ""
@@ -378,8 +378,8 @@ Partial Module GenAlbum
                             ' A result of 1 ends generation: the open file is closed and 1 is
                             ' returned to the caller.
                             If GenIndexThumbnailSection(hfo, varset, albumscheme, albumscheme.pageschemes(pageschemeindex), scaledpagescheme, genpathinfo, "", chapterinfo, _
-                                                        s_Res, _
-                                                        e_Res) = 1 Then
+                                                        startindex, _
+                                                        endindex) = 1 Then
                                 GenIndexPages = 1
                                 FileClose(hfo)
                                 Exit Function
