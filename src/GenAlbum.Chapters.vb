@@ -391,7 +391,9 @@ ende:
 
             Dim subchapterscreatedcount As Integer
             SetIndexMainPageVars(varset, DigiAlbumSchemes(theGenAlbumParam.config.mainschemeindex), "")
-            SetStdVarVal(varset, CHAPTER_DIRKEY, ConvHref(Mid(RemoveTailPathSeparator(genpathinfo.pathname.src), InStrRev(RemoveTailPathSeparator(genpathinfo.pathname.src), "\") + 1)))
+            Dim parentdir As String = "", chapterdirname As String = ""
+            SplitPath(RemoveTailPathSeparator(genpathinfo.pathname.src), parentdir, chapterdirname)
+            SetStdVarVal(varset, CHAPTER_DIRKEY, ConvHref(chapterdirname))
             Dim suppresskonstindexpage = False
             ' In pdf mode the index pages are not written up front. They are written after the
             ' picture pages below, so they can reflect the subchapters created there.
