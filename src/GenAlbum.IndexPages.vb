@@ -24,7 +24,7 @@ Partial Module GenAlbum
         SetStdVarVal(varset, CHAPTER_TITLE, thumbnailDir)
         SetStdVarVal(varset, CUR_TITLE_PRINT_SHORT, thumbnailDir)
         ' An empty path leaves the variable undefined rather than empty. SetScaledChapterVars
-        ' checks therelimagepath with IsStdVarDefined.
+        ' checks CHAPTER_MAINFULLPICFILENAME with IsStdVarDefined.
         If relpath <> "" Then
             SetStdVarVal(varset, CHAPTER_DESC, relpath)
         Else
@@ -247,7 +247,7 @@ Partial Module GenAlbum
         SetChapterInitPicPageVars(varset, albumscheme, scaledpagescheme, chapterinfo, relpicdirname)
 
 
-        ' Start with the sub-page variables undefined. thesubpagemaxindex stays undefined when the
+        ' Start with the sub-page variables undefined. CHAPTER_MAXSUBPAGEINDEX stays undefined when the
         ' chapter fits on one page.
         ResetStdVar(varset, CHAPTER_CURSUBPAGEINDEX)
         ResetStdVar(varset, CHAPTER_MAXSUBPAGEINDEX)

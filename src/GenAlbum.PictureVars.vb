@@ -32,7 +32,7 @@ Partial Module GenAlbum
         Dim exifrec As exif.ExifRecord
 
 
-        ' IS_ORIG_IMAGE is TRUE only when the original can be shown without a scaled copy.
+        ' PIC_ISORIGIMAGE is TRUE only when the original can be shown without a scaled copy.
         If IsScalingOfOrigImageNeeded(curimageinfo, scaledpagescheme.ScaledImageSize) Then
             var.ResetStdVar(varset, var.PIC_ISORIGIMAGE)
         Else
@@ -72,7 +72,7 @@ Partial Module GenAlbum
 
 
         If curimageinfo.addlink <> "" Then
-            ' A link with ":" or a leading slash is used unchanged. Here WITH_SCHEME is set even
+            ' A link with ":" or a leading slash is used unchanged. Here PIC_ORIGFILE_ADDLINK is set even
             ' when hasOrigLinkScheme is off.
             If VB.InStr(curimageinfo.addlink, ":") > 0 Or VB.Left(curimageinfo.addlink, 1) = "\" Or VB.Left(curimageinfo.addlink, 1) = "/" Then
                 var.SetStdVarVal(varset, var.PIC_ADDLINK, curimageinfo.addlink)
@@ -145,7 +145,7 @@ Partial Module GenAlbum
 
         If picimg_width <> 0 Then
             var.SetStdVarVal(varset, var.PIC_SCALEDWIDTH, Misc.StrInt(picimg_width, 0))
-            ' HEIGHT_WITH_LINK is taken from the width, and WIDTH_WITH_LINK from the height, at
+            ' PIC_SCALEDWIDTH66 and PIC_SCALEDHEIGHT66 hold the width and the height at
             ' two thirds. For example, a width of 1000 gives CInt(666.67) = 667.
             var.SetStdVarVal(varset, var.PIC_SCALEDWIDTH66, Misc.StrInt(CInt(picimg_width * 2 / 3), 0))
         Else
